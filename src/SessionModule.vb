@@ -1,0 +1,47 @@
+Option Strict Off
+Option Explicit On
+
+Imports COPTRLib
+Imports System.Drawing.Printing
+
+Partial Module SessionModule
+    Friend WithEvents pdocSession As New PrintDocument()
+    Friend _printFromOPOS As Boolean
+
+    Friend _OPOSPrinter As COPTRLib.OPOSPOSPrinterClass = Nothing
+    Friend _OPOSCodePage As Integer
+
+    Friend sessionPrintFont As Font
+    Friend sessionPrinterName As String
+    Friend sessionPrintAreaWidth As Single
+    Friend sessionPrintMarginLeft As Single
+    Friend IsPrintBankAccountInfo As Boolean
+
+    ''' <summary>
+    ''' Returns the configured session form number; only values 2 through 9 pass through unchanged,
+    ''' and anything else, including 1, becomes 0.
+    ''' </summary>
+    Friend Function SessionFormForDisplay(ByVal clsVariable As ClassGlobalVariable, ByVal displayType As SessionGlobal.DisplaySessionType) As Integer
+        SessionFormForDisplay = pRoMiSeProgramProperty.ProgramPropertyFunction.GetProgramPropertyValue(FrontUtil.clsUtilData.POSProgramPropertyList, 74, 0)
+
+        Select Case SessionFormForDisplay
+            Case 2, _
+                3, _
+                4, _
+                5, _
+                6, _
+                7, _
+                8, _
+                9
+
+                'Do nothing
+
+            Case Else
+                ' Any unrecognized setting value falls back to the default list, 0.
+                SessionFormForDisplay = 0
+
+        End Select
+
+    End Function
+
+End Module
