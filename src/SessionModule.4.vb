@@ -6,19 +6,13 @@ Imports POSSessionModule.SessionGlobal
 Partial Module SessionModule
 
     ''' <summary>
-    ''' Short form for plain lines: never header, never bold, always appended at the end of the
+    ''' The trailing arguments default to a plain line: never header, never bold, always appended at the end of the
     ''' list.
     ''' </summary>
     Friend Sub InsertDataIntoPrintSessionList(ByVal printSessionList As List(Of PrintSession_Data), ByVal lineType As PrintSession_Data.SessionLineType, _
-                                              ByVal leftText As String, ByVal rightText As String, ByVal centerText As String, _
-                                              ByVal isUnderLine As Boolean, ByVal isRedColor As Boolean)
-        InsertDataIntoPrintSessionList(printSessionList, lineType, leftText, rightText, centerText, isUnderLine, isRedColor, False, False, False)
-    End Sub
-
-    Friend Sub InsertDataIntoPrintSessionList(ByVal printSessionList As List(Of PrintSession_Data), ByVal lineType As PrintSession_Data.SessionLineType, _
-                                              ByVal leftText As String, ByVal rightText As String, ByVal centerText As String, _
-                                              ByVal isUnderLine As Boolean, ByVal isRedColor As Boolean, _
-                                              ByVal isHeader As Boolean, ByVal isBold As Boolean, ByVal insertAtFront As Boolean)
+                                              Optional ByVal leftText As String = "", Optional ByVal rightText As String = "", Optional ByVal centerText As String = "", _
+                                              Optional ByVal isUnderLine As Boolean = False, Optional ByVal isRedColor As Boolean = False, _
+                                              Optional ByVal isHeader As Boolean = False, Optional ByVal isBold As Boolean = False, Optional ByVal insertAtFront As Boolean = False)
         Dim newSessionData As New PrintSession_Data
         newSessionData.LineType = lineType
         newSessionData.LeftText = leftText

@@ -1,6 +1,5 @@
 Imports POSTypeClass
 Imports FrontUtil
-Imports POSSessionModule.SessionGlobal.DisplaySessionType
 Imports POSDBSQLFront.POSDBSQLString
 Imports POSSessionModule.SessionGlobal
 

@@ -1728,7 +1728,7 @@ Module SessionSysariaModule
         ' Another computer's number is looked up in the database. This terminal's number comes
         ' from its own properties; DBNull gives an empty string, so the marker is simply removed.
         If closeComputerID <> clsUtilData.POSComputerID Then
-            strRegisterNumber = GetComputerRegisterNumber(clsVariable.POSDBUtil, clsVariable.POSConn, closeComputerID)
+            strRegisterNumber = GetComputerRegistrationNumber(clsVariable.POSDBUtil, clsVariable.POSConn, closeComputerID)
         Else
             If IsDBNull(clsUtilData.POSComputerProperty("RegistrationNumber")) Then
                 strRegisterNumber = ""

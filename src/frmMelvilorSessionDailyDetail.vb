@@ -301,6 +301,14 @@ Friend Class frmMelvilorSessionDailyDetail
     End Sub
 
 #Region "NumberKeyPad"
+    ''' <summary>
+    ''' Types the key at the caret, over any selection; the decimal point goes in once only.
+    ''' </summary>
+    Private Sub InsertKeyPadTextIntoTextBox(ByVal txtBox As TextBox, ByVal keyText As String, Optional ByVal isDecimalPoint As Boolean = False)
+        If isDecimalPoint AndAlso InStr(txtBox.Text, keyText) > 0 Then Exit Sub
+        txtBox.SelectedText = keyText
+    End Sub
+
     Private Sub xcmdOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles xcmdOne.Click
         If (txtTarget Is Nothing) = False Then
             InsertKeyPadTextIntoTextBox(txtTarget, "1")
