@@ -132,10 +132,12 @@ Namespace FrontUtil
             Return HeaderLogoList(index)
         End Function
 
-        ''' <summary>Rewrites a numeric TextBox with StringFormat_Price, keeping the caret at the same distance from the end.</summary>
+        ''' <summary>Regroups the whole part of a typed amount ("1234.5" becomes "1,234.5"), leaving the typed decimals
+        ''' as they are and the caret at the same distance from the end.</summary>
         Public Sub FormatTextBoxForInsertAmount(ByVal txt As TextBox)
-            If Not IsNumeric(txt.Text) Then Exit Sub
-            Dim formatted As String = Format(CDec(txt.Text), StringFormat_Price)
+            Dim parts() As String = txt.Text.Replace(",", "").Split("."c)
+            If Not IsNumeric(parts(0)) Then Exit Sub
+            Dim formatted As String = Format(CDec(parts(0)), "#,##0") & If(parts.Length > 1, "." & parts(1), "")
             If formatted = txt.Text Then Exit Sub
             Dim fromEnd As Integer = txt.Text.Length - txt.SelectionStart
             txt.Text = formatted

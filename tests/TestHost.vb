@@ -26,8 +26,55 @@ Public MustInherit Class TestHost
 
     <TearDown>
     Public Sub CloseHost()
+        If dialogTimer IsNot Nothing Then dialogTimer.Dispose()
+        dialogTimer = Nothing
+        answers.Clear()
         conn.Dispose()
     End Sub
+
+    Private ReadOnly answers As New Queue(Of Action(Of Form))
+    Private ReadOnly answered As New HashSet(Of Form)
+    Private WithEvents dialogTimer As Timer
+
+    ''' <summary>Queues the answer to the next dialog the library shows, as a cashier would give it.</summary>
+    Protected Sub WhenDialogShown(ByVal answer As Action(Of Form))
+        answers.Enqueue(answer)
+        If dialogTimer Is Nothing Then
+            dialogTimer = New Timer With {.Interval = 100}
+            dialogTimer.Start()
+        End If
+    End Sub
+
+    Private Sub dialogTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles dialogTimer.Tick
+        If answers.Count = 0 Then Return
+        For Each shown As Form In Application.OpenForms
+            If shown.Visible AndAlso Not answered.Contains(shown) Then
+                answered.Add(shown)
+                answers.Dequeue()(shown)
+                Return
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Clicks the button of a dialog (a MessageBox's too) by its text, "&amp;" left out.</summary>
+    Protected Shared Sub ClickButton(ByVal dialog As Form, ByVal text As String)
+        For Each button In AllControls(dialog).OfType(Of Button)()
+            If button.Text.Replace("&", "") = text Then
+                button.PerformClick()
+                Return
+            End If
+        Next
+        Throw New ArgumentException("no button " & text & " on " & dialog.Text)
+    End Sub
+
+    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandChild In AllControls(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
 
     ''' <summary>The library as the host creates it, after the test has set the host's state.</summary>
     Protected Function NewSessionModule() As POSSessionModule.POSSessionModule
