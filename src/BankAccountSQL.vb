@@ -94,7 +94,7 @@ Public Class BankAccountSQL
         Next
 
         If strSessionComputer <> "" Then
-            strSessionComputer = Mid(strSessionComputer, 1, Len(strSessionComputer) - 3) & " AND "
+            strSessionComputer = "(" & Mid(strSessionComputer, 1, Len(strSessionComputer) - 3) & ") AND "
 
         End If
         strSQL = "Select sl.*, sd.IsMultipleSession From SessionBankAccountLink sl, SessionBankAccountDetail sd Where " & strSessionComputer & _
@@ -177,7 +177,7 @@ Public Class BankAccountSQL
 
         strSQL = "Update SessionBankAccountDetail Set AmountInAccount = " & amountInAccount & _
                         ", AccountBankID = " & accountBankID & _
-                        ", AccountInfomation = '" & pRoMiSeUtil.pRoMiSeUtil.ReplaceSuitableStringForSQL(accountInfo) & "', DespositStaffID = " & depositStaffID & ", DepositDateTime = " & depositDateTime & _
+                        ", AccountReference = '" & pRoMiSeUtil.pRoMiSeUtil.ReplaceSuitableStringForSQL(accountInfo) & "', DepositStaffID = " & depositStaffID & ", DepositDateTime = " & depositDateTime & _
                         ", SessionAccountStatus = " & accountStatus & ", SessionUpdateDate = " & updateDate & _
                         " Where AccountID = " & accountID & " AND AccountShopID = " & accountShopID & _
                         " AND SubAccountID = " & subAccountID

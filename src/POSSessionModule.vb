@@ -1280,6 +1280,8 @@ Public Class POSSessionModule
 
         End While
 
+        Return True
+
     End Function
 
 #End Region

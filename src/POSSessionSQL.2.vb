@@ -291,14 +291,14 @@ Partial Class POSSessionSQL
             ' Each price is rounded before summing. With 0 digits, 1.4 + 1.4 gives 1 + 1 = 2, not
             ' Round(2.8) = 3. CashOutAmount here is the number of entries, while
             ' CashoutOrderAmount is the summed quantity column.
-            sqlStr = " Select od.ProductName, ot.CashMovement, od.OrderStatusID, ot.TransactionStatusID, " & _
+            sqlStr = " Select od.ProductName, ot.CashMovement, od.OrderStatusID, ot.TransactionStatusID, od.CashOutType, " & _
             " Sum(Round(od.CashOutPrice, " & noDecimalDigitForCalculatePrice & ")) as CashOutPrice, " & _
             " Count(*) as CashOutAmount " & strExtraSelect & SelectComputer & _
             " From SessionDetailTemp" & sessionComID & " s, CashOutOrderTransaction ot, CashOutOrderDetail od " & _
             " Where ot.ComputerID = s.ComputerID AND ot.SessionID = s.SessionID AND " & _
             " ot.TransactionStatusID IN " & inCommingOrderStatus & _
             " AND ot.TransactionID = od.TransactionID AND " & _
-            " ot.ComputerID = od.ComputerID " & tmpStr & "Group By ot.CashMovement, od.ProductName, od.OrderStatusID, ot.TransactionStatusID " & groupByComputer & "Order by ot.CashMovement, od.ProductName"
+            " ot.ComputerID = od.ComputerID " & tmpStr & "Group By ot.CashMovement, od.ProductName, od.OrderStatusID, ot.TransactionStatusID, od.CashOutType " & groupByComputer & "Order by ot.CashMovement, od.ProductName"
 
 
         End If

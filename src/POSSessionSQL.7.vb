@@ -318,7 +318,7 @@ Partial Class POSSessionSQL
                        "UNION Select Sum(pd.Amount) as VoidManualQRPaymentAmount " & sqlComputerCon_Void & "From SessionTransactionDetailTemp" & sessionComID & " ot, PayDetail pd Where " & _
                        "ot.TransactionID =  pd.TransactionID AND ot.ComputerID = pd.ComputerID AND pd.SmartCardID = " & 13 & " AND  " & _
                        "ot.TransactionStatusID IN (" & 5 & ", " & 8 & ") AND  " & _
-                       "pd.CreditCardType = " & 2 & sqlGroupbyCon_Void
+                       "pd.CreditCardType = " & 2 & " " & sqlGroupbyCon_Void
         Return dbUtil.List(sqlStatement, objCnn)
     End Function
 

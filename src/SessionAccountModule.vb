@@ -84,7 +84,7 @@ Module SessionAccountModule
 
         accountCashAmount = 0
         For i As Integer = 0 To sessionIDList.Length - 1
-            accountCashAmount = accountCashAmount + BankAccountSQL.GetTotalPaymentFromReceipt(clsVariable.POSDBUtil, clsVariable.POSConn, sessionIDList(i), sessionComputerIDList(i), paymentTypeCompute, paymentDetailStatusCompute)
+            accountCashAmount = accountCashAmount + BankAccountSQL.GetTotalPaymentFromReceipt(clsVariable.POSDBUtil, clsVariable.POSConn, sessionIDList(i), sessionComputerIDList(i), paymentDetailStatusCompute, paymentTypeCompute)
 
             If hasCashInOutForBankAccount = True Then
                 Dim cashInAmount As Decimal

@@ -14,7 +14,7 @@ Partial Module SessionModule
             Case 3, 4
                 ' Exit Sub skips the temp-table build, the cash-in-drawer step and
                 ' DropSessionTempTable, so the routine called here has to cover those itself.
-                SetSysariaSessionDetailIntoDataTable(clsVariable, sessionID, computerID, sessionStartDate, viewAccountType, displayType, threeColumnFormatType)
+                SetSysariaSessionDetailIntoDataTable(clsVariable, sessionID, computerID, sessionStartDate, sessionEndDate, viewAccountType, displayType, threeColumnFormatType)
                 Exit Sub
             Case 7 '16Column
                 ' hasMax5Column stays False for every format except 7 and is only read by

@@ -59,7 +59,7 @@ Partial Module SessionModule
                 If displayType = DisplaySessionType.AllSessionInOneDay Then
                     Select Case saleStockOnlyType
                         Case DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
-                            strTemp = FrontUtil.POSLanguageFunction.GetLanguageText(28, 14, "Consolidate Sale && Non Sale")
+                            strTemp = FrontUtil.POSLanguageFunction.GetLanguageText(28, 14, "Consolidate Sale & Non Sale")
                         Case DisplaySaleAndStockOnlyType.OnlySaleTransaction
                             strTemp = FrontUtil.POSLanguageFunction.GetLanguageText(28, 15, "Consolidate Sale")
                         Case DisplaySaleAndStockOnlyType.OnlyStockOnlyTransaction

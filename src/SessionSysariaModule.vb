@@ -12,12 +12,12 @@ Imports POSRedeemPoint.POSRewardAndRedeemPoint
 ''' </summary>
 Module SessionSysariaModule
     'Create Date: 31 Jan 2013
-    Friend Sub SetSysariaSessionDetailIntoDataTable(ByVal clsVariable As ClassGlobalVariable, ByVal sessionID As Integer, ByVal computerID As Integer, ByVal sessionDate As String, _
+    Friend Sub SetSysariaSessionDetailIntoDataTable(ByVal clsVariable As ClassGlobalVariable, ByVal sessionID As Integer, ByVal computerID As Integer, ByVal sessionDate As String, ByVal sessionEndDate As String, _
                                                   ByVal viewAccountType As ViewReceiptAccountType, ByVal displayType As SessionGlobal.DisplaySessionType, ByVal sessionForm As Integer)
         ' Loads every SessionGlobal table the two layouts print from. Each table is either queried
         ' or set to a new empty DataTable, so the print routines can read Rows.Count directly.
         ' sessionID reaches only the temp-order build and the previous-session queries, and
-        ' sessionDate only the temp-order build. Everything else is keyed by computer ID.
+        ' the two dates only the temp-order build. Everything else is keyed by computer ID.
         Dim bolHasDeposit, bolIsTLSC As Boolean
         Dim bolHasAllSale, bolHasStockOnlySale, bolHasStockOnly As Boolean
         Dim intDisplayProductType, intDeleteByComputer As Integer
@@ -78,8 +78,8 @@ Module SessionSysariaModule
         GetProductGroupIDAndPayTypeIDNotIncludeInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.dtProductGroupField, szExcludeProductGroupID, szExcludePayTypeID)
         ' This is the only call here that receives the session ID, the date range, the account
         ' sale mode and the exclusion lists. The summary queries after it get just the computer
-        ' ID, so it must run first. The same date is passed as both start and end.
-        SQLTempOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.dtOrderTransactionField, clsUtilData.dtProductGroupField, sessionID, computerID, sessionDate, sessionDate, clsUtilData.POSShopID, _
+        ' ID, so it must run first.
+        SQLTempOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.dtOrderTransactionField, clsUtilData.dtProductGroupField, sessionID, computerID, sessionDate, sessionEndDate, clsUtilData.POSShopID, _
                                     clsUtilData.POSComputerID, bolHasStockOnly, clsUtilData.POSHasRedeemPoint, strViewSaleMode, bolHasDeposit, "", szExcludeProductGroupID, szExcludePayTypeID, _
                                     SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
 
@@ -1655,7 +1655,6 @@ Module SessionSysariaModule
         ' Lists cash-in rows, then cash-out rows, each with a heading and a total line. An empty
         ' table returns at once and leaves dclTotalCashInOut as passed.
         If dtSessionCashInOut.Rows.Count = 0 Then Exit Sub
-        dclTotalCashInOut = CDec(0)
         'find total row
         Dim intLoop As Integer
         For intLoop = 0 To dtSessionCashInOut.Rows.Count - 1
@@ -1675,6 +1674,7 @@ Module SessionSysariaModule
         ' Two passes: CashMovement 1 for Cash In, -1 for Cash Out. Rows with any other value are
         ' never printed.
         For i = 0 To 1
+            dclTotalCashInOut = CDec(0)
             If i = 0 Then
                 strFilterString = "CashMovement = 1"
             Else

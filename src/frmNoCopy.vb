@@ -6,7 +6,7 @@ Friend Class frmNoCopy
     Private _maximumAmount As Integer
     Public ReadOnly Property NoCopy() As Integer
         Get
-            Return Convert.ToInt32(nudNoCopy.Value)
+            Return CInt(nudNoCopy.Text)
         End Get
     End Property
 

@@ -105,10 +105,11 @@ Namespace POSTypeClass
         ShopType_Bakery = 3
     End Enum
 
-    ''' <summary>Two-receipt-account mode (clsUtilData.POS2ReceiptAccountType; the library compares it with 2).</summary>
+    ''' <summary>Two-receipt-account mode (clsUtilData.POS2ReceiptAccountType; the library compares it with 2, and
+    ''' frmDisplayCompleteSession and frmDisplayAllSessionFenmeNix treat 0 and 4 as the one-account modes).</summary>
     Public Enum POS2ReceiptAccountTypeList
         AllAccount = 0
-        AccountA = 1
+        AccountA = 4
         TwoReceiptType = 2
     End Enum
 

@@ -22,6 +22,9 @@ Public MustInherit Class TestHost
         Next
         Execute(File.ReadAllText(Path.Combine(TestContext.CurrentContext.TestDirectory, "data.sql")))
         POSHost.LoadHostState(dbUtil, conn)
+        unansweredDialog = Nothing
+        dialogTimer = New Timer With {.Interval = 100}
+        dialogTimer.Start()
     End Sub
 
     <TearDown>
@@ -30,30 +33,38 @@ Public MustInherit Class TestHost
         dialogTimer = Nothing
         answers.Clear()
         conn.Dispose()
+        If unansweredDialog IsNot Nothing Then Assert.Fail("a dialog nobody answered was disposed of: " & unansweredDialog)
     End Sub
 
     Private ReadOnly answers As New Queue(Of Action(Of Form))
     Private ReadOnly answered As New HashSet(Of Form)
     Private WithEvents dialogTimer As Timer
+    Private unansweredSince As Date
+    Private unansweredDialog As String
 
     ''' <summary>Queues the answer to the next dialog the library shows, as a cashier would give it.</summary>
     Protected Sub WhenDialogShown(ByVal answer As Action(Of Form))
         answers.Enqueue(answer)
-        If dialogTimer Is Nothing Then
-            dialogTimer = New Timer With {.Interval = 100}
-            dialogTimer.Start()
-        End If
     End Sub
 
+    ' A dialog no answer was queued for is disposed of after 20 seconds, and the test fails, so a run never hangs.
     Private Sub dialogTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles dialogTimer.Tick
-        If answers.Count = 0 Then Return
         For Each shown As Form In Application.OpenForms
             If shown.Visible AndAlso Not answered.Contains(shown) Then
-                answered.Add(shown)
-                answers.Dequeue()(shown)
+                If answers.Count > 0 Then
+                    answered.Add(shown)
+                    answers.Dequeue()(shown)
+                ElseIf unansweredSince = Date.MinValue Then
+                    unansweredSince = Now
+                ElseIf Now - unansweredSince > TimeSpan.FromSeconds(20) Then
+                    unansweredDialog = shown.Text
+                    unansweredSince = Date.MinValue
+                    shown.Dispose()
+                End If
                 Return
             End If
         Next
+        unansweredSince = Date.MinValue
     End Sub
 
     ''' <summary>Clicks the button of a dialog (a MessageBox's too) by its text, "&amp;" left out.</summary>

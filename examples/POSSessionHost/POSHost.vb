@@ -29,12 +29,23 @@ Public Module POSHost
         POSProgramPropertyList = Query(conn, "SELECT ProgramTypeID, PropertyValue, PropertyTextValue FROM ProgramProperty")
         POSFunction = CInt(POSComputerProperty("POSFunction"))
         POSCurrentInterface = CInt(POSShopProperty("ShopType"))
+        ' Feature switches of the POS program's own setup ("true" turns one on; a missing key leaves it off).
+        POSHasCashOutFeature = settings("HasCashOutFeature") = "true"
+        POSHas2ReceiptAccount = settings("Has2ReceiptAccount") = "true"
+        ' Two-receipt-account mode (0 when missing) and the business logo, entry 1 of the logo list (none when no file is named).
+        POS2ReceiptAccountType = CInt(Val(settings("TwoReceiptAccountType")))
+        HeaderLogoList = New List(Of FrontUtil.HeaderLogo_Data) From {Nothing, New FrontUtil.HeaderLogo_Data With {.HeaderLogo = If(settings("HeaderLogo") = "", Nothing, Drawing.Image.FromFile(settings("HeaderLogo")))}}
         dtOrderTransactionField = POSUtilSQL.GetTableInfo(dbUtil, conn, "OrderTransaction")
         dtOtherIncomeField = POSUtilSQL.GetTableInfo(dbUtil, conn, "OrderTransactionOtherIncomeDetail")
         dtProductGroupField = POSUtilSQL.GetTableInfo(dbUtil, conn, "ProductGroup")
         POSReceiptPrinter.PrinterName = settings("ReceiptPrinter")
         POSPrintReceiptFromOPOS = CBool(settings("PrintFromOPOS"))
-        If POSPrintReceiptFromOPOS Then OPOSReceiptPrinter = New COPTRLib.OPOSPOSPrinterClass
+        If POSPrintReceiptFromOPOS Then
+            ' The OPOS receipt printer, opened and claimed as the POS program does (the stand-in's device is a text file).
+            OPOSReceiptPrinter = New COPTRLib.OPOSPOSPrinterClass
+            OPOSReceiptPrinter.Open(settings("OPOSOutputFile"))
+            OPOSReceiptPrinter.ClaimDevice(1000)
+        End If
     End Sub
 
     ''' <summary>Runs a SELECT with (name, value) parameter pairs.</summary>

@@ -44,7 +44,8 @@ Public Module Program
                 Console.WriteLine("computerID=" & computerID)
             Case "open"
                 sessionModule.SetCurrentSession(hasSession)
-                Console.WriteLine("result=" & sessionModule.OpenNewSession(args.Length > 1 AndAlso args(1) = "ask"))
+                ' As the POS does, a shift is opened only when this computer has none open.
+                If Not hasSession Then Console.WriteLine("result=" & sessionModule.OpenNewSession(args.Length > 1 AndAlso args(1) = "ask"))
                 Console.WriteLine("sessionID=" & clsUtilData.POSCurrentSessionID)
             Case "edit-open"
                 sessionModule.SetCurrentSession(hasSession)
@@ -99,6 +100,17 @@ Public Module Program
                 Dim resultText As String = ""
                 Console.WriteLine("result=" & sessionModule.PrintSessionAccountInformation(CInt(args(1)), CInt(args(2)), IntArg(args, 3, 0), staff.iStaffID, account, resultText))
                 Console.WriteLine("resultText=" & resultText)
+            Case "bank-sql"
+                ' J20: the host records the deposit (bank, reference, status) with BankAccountSQL, then reads it back.
+                Dim account = sessionModule.GetSessionBankAccountInfo(CInt(args(1)), CInt(args(2)))
+                Using conn = OpenConnection()
+                    Dim dbUtil As New POSMySQL.POSControl.CDBUtil
+                    Dim depositTime = pRoMiSeUtil.pRoMiSeUtil.FormatDateTimeForMySQL(POSDBSQLFront.POSUtilSQL.GetServerCurrentDateTime(dbUtil, conn))
+                    Console.WriteLine("rows=" & BankAccountSQL.UpdateSessionBankAccountDetail(dbUtil, conn, Nothing, CInt(args(1)), CInt(args(2)), 0, account.AmountInAccount, CInt(args(3)), args(4), staff.iStaffID, depositTime, IntArg(args, 5, 2), depositTime))
+                End Using
+                account = sessionModule.GetSessionBankAccountInfo(CInt(args(1)), CInt(args(2)))
+                WriteAccount(account)
+                Console.WriteLine("reference=" & account.AccountReference & " staff=" & account.DepositStaffID & " deposited=" & account.DepositDateTime.ToString("yyyy-MM-dd HH:mm:ss"))
             Case "end-day-option"
                 Console.WriteLine("checkStockCount=" & SessionEndDayProperty_Data.SetSessionEndDayProperty(If(args.Length > 1, args(1), "")).CheckStockCountBeforeEndDayType.ToString())
             Case Else
