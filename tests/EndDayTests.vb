@@ -56,9 +56,8 @@ Public Class EndDayTests
         Next
     End Sub
 
-    Private Sub SetProperty(ByVal id As Integer, ByVal value As Integer, Optional ByVal text As String = "")
-        Execute("UPDATE ProgramProperty SET PropertyValue = @v, PropertyTextValue = @t WHERE ProgramTypeID = @id", "@id", id, "@v", value, "@t", text)
-        POSHost.LoadHostState(dbUtil, conn)
+    Private Shadows Sub SetProperty(ByVal id As Integer, ByVal value As Integer, Optional ByVal text As String = "")
+        MyBase.SetProperty(id, value, text)
         clsUtilData.POSHasCashOutFeature = True
     End Sub
 

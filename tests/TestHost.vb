@@ -53,7 +53,8 @@ Public MustInherit Class TestHost
             If shown.Visible AndAlso Not answered.Contains(shown) Then
                 If answers.Count > 0 Then
                     answered.Add(shown)
-                    answers.Dequeue()(shown)
+                    ' Run after this tick, so a dialog the answer opens is answered by the next one.
+                    shown.BeginInvoke(answers.Dequeue(), shown)
                 ElseIf unansweredSince = Date.MinValue Then
                     unansweredSince = Now
                 ElseIf Now - unansweredSince > TimeSpan.FromSeconds(20) Then
@@ -86,6 +87,12 @@ Public MustInherit Class TestHost
             Next
         Next
     End Function
+
+    ''' <summary>Sets a program property in the database and has the host read its state again.</summary>
+    Protected Sub SetProperty(ByVal id As Integer, ByVal value As Integer, Optional ByVal text As String = "")
+        Execute("REPLACE INTO ProgramProperty (ProgramTypeID, PropertyValue, PropertyTextValue) VALUES (@id, @v, @t)", "@id", id, "@v", value, "@t", text)
+        POSHost.LoadHostState(dbUtil, conn)
+    End Sub
 
     ''' <summary>The library as the host creates it, after the test has set the host's state.</summary>
     Protected Function NewSessionModule() As POSSessionModule.POSSessionModule
