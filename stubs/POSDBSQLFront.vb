@@ -24,7 +24,7 @@ Namespace POSDBSQLFront
     Public Class POSUtilSQL
 
         ' Runs a SELECT with parameters given as (name, value) pairs; opens the connection when closed.
-        Private Shared Function ListWithParameters(ByVal conn As MySqlConnection, ByVal sql As String, ByVal ParamArray nameValue() As Object) As DataTable
+        Friend Shared Function ListWithParameters(ByVal conn As MySqlConnection, ByVal sql As String, ByVal ParamArray nameValue() As Object) As DataTable
             If conn.State = ConnectionState.Closed Then conn.Open()
             Dim dt As New DataTable()
             Using cmd As New MySqlCommand(sql, conn)

@@ -83,16 +83,7 @@ Namespace POSFrontReport
         End Sub
 
         Private Function Query(ByVal sql As String, ByVal shopID As Integer, ByVal startDate As Date, ByVal endDate As Date) As DataTable
-            Dim dt As New DataTable
-            Using cmd As New MySqlCommand(sql, _conn)
-                cmd.Parameters.AddWithValue("@shopID", shopID)
-                cmd.Parameters.AddWithValue("@startDate", startDate.Date)
-                cmd.Parameters.AddWithValue("@endDate", endDate.Date)
-                Using da As New MySqlDataAdapter(cmd)
-                    da.Fill(dt)
-                End Using
-            End Using
-            Return dt
+            Return POSDBSQLFront.POSUtilSQL.ListWithParameters(_conn, sql, "@shopID", shopID, "@startDate", startDate.Date, "@endDate", endDate.Date)
         End Function
 
         Private Sub StartReport(ByVal title As String, ByVal shopName As String, ByVal accountingCode As String, ByVal startDate As Date, ByVal endDate As Date)
