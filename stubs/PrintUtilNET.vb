@@ -49,21 +49,25 @@ Namespace PrintUtilNET
             DrawText(g, f, rightText, brush, rightLeft, yPos)
         End Sub
 
-        ''' <summary>Repeats text ("-" when empty) across the print width, then moves down nextNoLine lines.
-        ''' n (always 0 from the library) is not used.</summary>
+        ''' <summary>Prints text once from the left margin across the print width, going on to the next line where it is
+        ''' longer than the width (an empty text leaves a blank line); returns the y below it, each line taking nextNoLine
+        ''' lines. n (always 0 from the library) is not used.</summary>
         Public Function PrintAcrossPage(ByVal g As Graphics, ByVal f As Font, ByVal text As String, ByVal marginLeft As Single, ByVal marginRight As Single,
                                         ByVal yPos As Single, ByVal brush As Brush, ByVal n As Integer, ByVal nextNoLine As Integer) As Single
-            If text = "" Then text = "-"
-            Dim line As String = text
-            While TextWidth(g, f, line & text) <= marginRight - marginLeft
-                line &= text
-            End While
-            DrawText(g, f, line, brush, marginLeft, yPos)
-            Return NextLine(g, f, yPos, nextNoLine)
+            For Each line As String In TextArrayForMultilpleLine(g, f, text, marginLeft, marginRight)
+                DrawText(g, f, line, brush, marginLeft, yPos)
+                yPos = NextLine(g, f, yPos, nextNoLine)
+            Next
+            Return yPos
         End Function
 
         Public Function PrintDotLineAcrossPage(ByVal g As Graphics, ByVal f As Font, ByVal marginLeft As Single, ByVal marginRight As Single, ByVal yPos As Single) As Single
-            Return PrintAcrossPage(g, f, "-", marginLeft, marginRight, yPos, Brushes.Black, 0, 1)
+            Dim line As String = "-"
+            While TextWidth(g, f, line & "-") <= marginRight - marginLeft
+                line &= "-"
+            End While
+            DrawText(g, f, line, Brushes.Black, marginLeft, yPos)
+            Return NextLine(g, f, yPos, 1)
         End Function
 
         ''' <summary>Draws the image at (xPos, yTop) at its own size, shrunk to fit up to marginRight and yBottom;
@@ -220,13 +224,18 @@ Namespace PrintUtilNET
             PrintLine(printer, Space(Math.Max(0, (printer.RecLineChars - Columns(text)) \ 2)) & text, isUnderLine)
         End Sub
 
+        ''' <summary>Prints text once from the first column, going on to the next line where it is longer than the line
+        ''' (an empty text leaves a blank line).</summary>
         Public Sub PrintAcrossPage(ByVal printer As OPOSPOSPrinterClass, ByVal text As String, ByVal codePage As Integer, ByVal n As Integer,
                                    ByVal isUnderLine As Boolean, ByVal flag1 As Boolean, ByVal flag2 As Boolean)
-            If text = "" Then text = "-"
-            Dim line As String = text
-            While Columns(line & text) <= printer.RecLineChars
-                line &= text
-            End While
+            Dim line As String = ""
+            For Each c As Char In If(text, "")
+                If Not IsCombiningMark(c) AndAlso Columns(line) = printer.RecLineChars Then
+                    PrintLine(printer, line, isUnderLine)
+                    line = ""
+                End If
+                line &= c
+            Next
             PrintLine(printer, line, isUnderLine)
         End Sub
 

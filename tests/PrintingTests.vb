@@ -62,6 +62,17 @@ Public Class PrintingTests
         End Using
     End Function
 
+    ''' <summary>Has the host print on the OPOS receipt printer; returns the stand-in's emptied output file.</summary>
+    Private Shared Function PrintOnOposPrinter() As String
+        Dim receiptFile = Path.Combine(TestContext.CurrentContext.TestDirectory, ConfigurationManager.AppSettings("OPOSOutputFile"))
+        File.Delete(receiptFile)
+        clsUtilData.POSPrintReceiptFromOPOS = True
+        clsUtilData.OPOSReceiptPrinter = New COPTRLib.OPOSPOSPrinterClass
+        clsUtilData.OPOSReceiptPrinter.Open(receiptFile)
+        clsUtilData.OPOSReceiptPrinter.ClaimDevice(1000)
+        Return receiptFile
+    End Function
+
     <Test>
     Public Sub OpenNewSessionPrintsTheOpeningSlipOnTheReceiptPrinter()
         OpenShiftWith4321_50()
@@ -82,13 +93,7 @@ Public Class PrintingTests
 
     <Test>
     Public Sub OpenNewSessionPrintsTheOpeningSlipOnTheOposPrinter()
-        Dim receiptFile = Path.Combine(TestContext.CurrentContext.TestDirectory, ConfigurationManager.AppSettings("OPOSOutputFile"))
-        File.Delete(receiptFile)
-        clsUtilData.POSPrintReceiptFromOPOS = True
-        clsUtilData.OPOSReceiptPrinter = New COPTRLib.OPOSPOSPrinterClass
-        clsUtilData.OPOSReceiptPrinter.Open(receiptFile)
-        clsUtilData.OPOSReceiptPrinter.ClaimDevice(1000)
-
+        Dim receiptFile = PrintOnOposPrinter()
         OpenShiftWith4321_50()
 
         Dim lines = File.ReadAllLines(receiptFile)
@@ -97,6 +102,22 @@ Public Class PrintingTests
         ' 42 columns: the label takes 14 (its 7 vowel and tone marks stand over or under letters), the amount 8.
         Assert.Contains("เงินเริ่มต้นในลิ้นชัก" & Space(20) & "4,321.50", lines)
         Assert.AreEqual({"[cut]", "[end transaction]"}, lines.Skip(lines.Length - 2))
+    End Sub
+
+    <Test>
+    Public Sub CloseCurrentSessionPrintsTheShiftCloseCaptionOnce()
+        AddShift(1)
+        AnswerClose("700")
+        Assert.IsTrue(NewSessionModule().CloseCurrentSession(1, 1, clsUtilData.POSStaffData))
+        ' The slip's title and the caption above the shop summary: two lines, each with the text once.
+        Dim captions = Function(slip As String) slip.Split({vbLf}, StringSplitOptions.None).Select(Function(line) Regex.Matches(line, "Shift Close").Count).Where(Function(n) n > 0)
+        Assert.AreEqual({1, 1}, captions(Run("pdftotext", """" & PrintedPdfs("Shift Close", 1).Single() & """ -")))
+
+        Dim receiptFile = PrintOnOposPrinter()
+        AddShift(2)
+        AnswerClose("700")
+        Assert.IsTrue(NewSessionModule().CloseCurrentSession(2, 1, clsUtilData.POSStaffData))
+        Assert.AreEqual({1, 1}, captions(File.ReadAllText(receiptFile)))
     End Sub
 
     <Test>
