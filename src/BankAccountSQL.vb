@@ -269,6 +269,7 @@ Public Class BankAccountSQL
         End If
         strSQL = "Select s.*, sbl.AccountID, sbl.AccountShopID From Session s, SessionBankAccountLink sbl, SessionBankAccountDetail sd" & _
                     " Where sd.AccountDate >= " & startSessionDate & " AND sd.AccountDate <= " & endSessionDate & strStatus & _
+                    " AND sd.AccountShopID = " & shopID & _
                     " AND sbl.AccountID = sd.AccountID AND sbl.AccountShopID = sd.AccountShopID AND " & _
                         " sbl.SessionID = s.SessionID AND sbl.ComputerID = s.ComputerID AND sd.SubAccountID = 0 "
         dtSessionInfo = dbUtil.List(strSQL, objCnn)
@@ -276,7 +277,8 @@ Public Class BankAccountSQL
                 "From SessionBankAccountDetail sd LEFT OUTER JOIN DepositBank dA ON " & _
                 " sd.AccountBankID = dA.BankID " & _
                 " Where sd.AccountDate >= " & startSessionDate & " AND sd.AccountDate <= " & endSessionDate & strStatus & _
-                "Order by sd.AccountDate, sd.AccountShopID, sd.AccountID "
+                " AND sd.AccountShopID = " & shopID & _
+                " Order by sd.AccountDate, sd.AccountShopID, sd.AccountID "
 
         Return dbUtil.List(strSQL, objCnn)
     End Function

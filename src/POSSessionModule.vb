@@ -420,9 +420,7 @@ Public Class POSSessionModule
             '//Print the Session Amount Open
             If GetProgramPropertyValue(POSProgramPropertyList, 64, 0) = 1 Then
                 If clsUtilData.POSFunction <> ProgramFunction.Promotion Then
-                    ' The slip is built for this computer's current session, not for the sessionID
-                    ' passed in.
-                    PrintOpenSessionAmount(clsUtilData.POSCurrentSessionID, clsUtilData.POSComputerID, clsUtilData.POSShopID)
+                    PrintOpenSessionAmount(sessionID, sessionComputerID, clsUtilData.POSShopID)
                 End If
             End If
         End If

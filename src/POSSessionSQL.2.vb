@@ -13,10 +13,7 @@ Partial Class POSSessionSQL
             tmpStr = " AND sp.TransactionStatusID IN (" & transStatus & ") "
         End If
         If orderStatus <> "" Then
-            If tmpStr <> "" Then
-                tmpStr = tmpStr & " AND "
-            End If
-            tmpStr = tmpStr & " sp.OrderStatusID IN (" & orderStatus & ") "
+            tmpStr = tmpStr & " AND sp.OrderStatusID IN (" & orderStatus & ") "
         End If
         Dim sumDt As DataTable
         Dim i As Integer
@@ -155,7 +152,7 @@ Partial Class POSSessionSQL
         "  sd.ShopID = pl.ProductLevelID " & tmpStr & " AND pg.ProductGroupCode IN (" & tmpStr1 & ") " & _
         " Group by sd.SaleMode, pl.ProductLevelCode, pl.ProductLevelName, pg.ProductGroupName, pl.ProductLevelID, pg.ProductGroupID, " & _
         "  pg.ProductGroupOrdering " & _
-        " UNION Select 0 as SaleMode, " & groupNameSql & " as GroupName, pg.ProductGroupID as GroupID, " & _
+        " UNION ALL Select 0 as SaleMode, " & groupNameSql & " as GroupName, pg.ProductGroupID as GroupID, " & _
         " Sum(sd.Amount) as TotalAmount, Sum(sd.TotalPrice) as TotalSalePrice, pg.ProductGroupOrdering From SessionOrderDetailTemp" & sessionComID & _
         " sd, Products p, ProductDept pd, ProductGroup pg, " & _
         "   ProductLevel pl Where sd.ProductID = p.ProductID And p.ProductDeptID = pd.ProductDeptID AND pd.ProductGroupID = pg.ProductGroupID AND  " & _

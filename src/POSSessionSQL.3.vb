@@ -265,6 +265,7 @@ Partial Class POSSessionSQL
 
         openSessionDateTime = DateTime.MinValue
         closeSessionDateTime = DateTime.MinValue
+        isExistOpeningSession = False
         ' Finds the earliest open time and the latest close time over all sessions.
         ' DateTime.MinValue means "not yet set", so the first real value always replaces it.
         For row = 0 To dtbOnSession.Rows.Count - 1
@@ -276,9 +277,6 @@ Partial Class POSSessionSQL
                 ' This changes only the in-memory row, not the Session table.
                 dtbOnSession.Rows(row).Item("OpenSessionDateTime") = DateTime.MinValue
             End If
-            ' The flag is reset on each row, so after the loop it holds the result for the last
-            ' row only, unless the check after the loop sets it.
-            isExistOpeningSession = False
             If Not IsDBNull(dtbOnSession.Rows(row).Item("CloseSessionDateTime")) Then
                 If (closeSessionDateTime < dtbOnSession.Rows(row).Item("CloseSessionDateTime")) Or (closeSessionDateTime = DateTime.MinValue) Then
                     closeSessionDateTime = dtbOnSession.Rows(row).Item("CloseSessionDateTime")
@@ -341,8 +339,8 @@ Partial Class POSSessionSQL
         End If
 
         If productGroupIDNotIn <> "" Then
-            firstPartResult = " LEFT OUTER JOIN Products p ON hp.ProductID = p.ProductID " & _
-            " LEFT OUTER JOIN ProductDept pd ON p.ProductDeptID = pd.ProductDeptID AND pd.ProductGroupID NOT IN " & _
+            firstPartResult = " INNER JOIN Products p ON hp.ProductID = p.ProductID " & _
+            " INNER JOIN ProductDept pd ON p.ProductDeptID = pd.ProductDeptID AND pd.ProductGroupID NOT IN " & _
             "(" & productGroupIDNotIn & ") "
         Else
             firstPartResult = ""

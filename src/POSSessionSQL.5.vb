@@ -121,7 +121,7 @@ Partial Friend Class POSSessionSQL
             sql = "Insert INTO PreviousSessionTransactionDetail" & comID & _
                   "(SessionID, SessionComputerID, TransactionID, ComputerID, " & _
                   " OtherAmountDiscount, ServiceCharge, OtherIncome, TransactionExcludeVAT) " & _
-                  " Select ps.SessionID, ps.SessionComputerID, ot.TransactionID, ot.ComputerID, " & _
+                  " Select Distinct ps.SessionID, ps.SessionComputerID, ot.TransactionID, ot.ComputerID, " & _
                   "  Round(ot.OtherAmountDiscount, " & noDecimalDigitForCalculatePrice & ")," & _
                  "  (Round(ServiceCharge, " & noDecimalDigitForCalculatePrice & ") + Round(ServiceChargeVAT, " & noDecimalDigitForCalculatePrice & "))" & _
                 strIncomeValue & ", " & _
@@ -185,8 +185,8 @@ Partial Friend Class POSSessionSQL
                " INNER JOIN OrderDiscountDetail odd" & _
                " ON od.OrderDetailID = odd.OrderDetailID AND od.TransactionID = odd.TransactionID AND " & _
                 "   od.ComputerID = odd.ComputerID " & _
-                " LEFT OUTER JOIN Products p ON od.ProductID = p.ProductID " & _
-                " LEFT OUTER JOIN ProductDept pd ON pd.ProductDeptID = p.ProductDeptID" & _
+                " INNER JOIN Products p ON od.ProductID = p.ProductID " & _
+                " INNER JOIN ProductDept pd ON pd.ProductDeptID = p.ProductDeptID" & _
                 " AND pd.ProductGroupID NOT IN (" & productGroupIDNotIn & ") " & _
                " Where  od.OrderStatusID IN (1,5) AND " & _
                 "   od.ProductSetType NOT IN (-1,-3) " & _

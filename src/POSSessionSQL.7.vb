@@ -315,7 +315,7 @@ Partial Class POSSessionSQL
         Dim sqlStatement As String
         sqlStatement = "Select Sum(PaymentAmount) as VoidManualQRPaymentAmount " & sqlComputerCon & "From SessionDetailTemp" & sessionComID & " sd, EDC_PaymentInfo p " & _
                        "Where sd.SessionID = p.VoidSessionID AND sd.ComputerID = p.VoidSessionComputerID AND p.IsManualVoid = 1 " & sqlGroupbyCon & " " & _
-                       "UNION Select Sum(pd.Amount) as VoidManualQRPaymentAmount " & sqlComputerCon_Void & "From SessionTransactionDetailTemp" & sessionComID & " ot, PayDetail pd Where " & _
+                       "UNION ALL Select Sum(pd.Amount) as VoidManualQRPaymentAmount " & sqlComputerCon_Void & "From SessionTransactionDetailTemp" & sessionComID & " ot, PayDetail pd Where " & _
                        "ot.TransactionID =  pd.TransactionID AND ot.ComputerID = pd.ComputerID AND pd.SmartCardID = " & 13 & " AND  " & _
                        "ot.TransactionStatusID IN (" & 5 & ", " & 8 & ") AND  " & _
                        "pd.CreditCardType = " & 2 & " " & sqlGroupbyCon_Void

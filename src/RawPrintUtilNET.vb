@@ -72,7 +72,7 @@ Friend Module RawPrintUtilNET
         printStr &= strCenter
         If RightStrStart < CenterStrEnd Then
             ' The cut right text ends one column short of totalCharacter.
-            printStr &= Mid(strRight, 1, totalCharacter - CenterStrEnd - 4) & "..."
+            printStr &= Mid(strRight, 1, Math.Max(0, totalCharacter - CenterStrEnd - 4)) & "..."
         Else
             For counter As Integer = CenterStrEnd To RightStrStart - 1
                 printStr &= " "
@@ -111,6 +111,6 @@ Friend Module RawPrintUtilNET
     Public Function OpenRawPrinterPortDrawer() As String
         ' ESC p is the ESC/POS drawer-kick command. Send it raw to the receipt printer, not as
         ' printed text.
-        Return Chr(27) & "p" & Chr(0) & "0"
+        Return Chr(27) & "p" & Chr(0) & "0" & "0"
     End Function
 End Module

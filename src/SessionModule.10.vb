@@ -542,6 +542,7 @@ Partial Module SessionModule
                         End Try
 
                 End Select
+                If pLine.IsBold = True Then newFont.Dispose()
             Next
 
         Catch ex As Exception

@@ -238,13 +238,14 @@ Partial Module SessionModule
             Next
 
             ' Ends transaction mode and releases the buffered slips. If a line throws before this,
-            ' the buffer is not submitted here.
+            ' the Catch below ends transaction mode instead.
             _OPOSPrinter.TransactionPrint(2, 12)
 
         Catch ex As Exception
             If clsUtilData.POSSaveToLogFile = True Then
                 clsUtilData.WriteDataToLogFile("Print Session From OPOS Failed At Step : " & printProcessName & vbLf & " : " & ex.ToString, "")
             End If
+            _OPOSPrinter.TransactionPrint(2, 12)
             Throw ex
         End Try
         ' Reached only when nothing above threw, because the Catch block rethrows.
@@ -307,9 +308,9 @@ Partial Module SessionModule
                     ' no end time, so an open session shows only its start.
                     If sessionData.CloseSessionTime <> #12:00:00 AM# Then _
                         headerText = headerText & " " & POSLanguageFunction.GetLanguageText(27, 120, "ถึง") & " " & FormatDateTimeForDisplay(sessionData.CloseSessionTime, clsUtilData.StringFormat_Time, clsUtilData.CurrentCultureString)
-                End If
 
-                InsertDataIntoPrintSessionList(SessionGlobal._printBankAccountList, PrintSession_Data.SessionLineType.LineType_PrintLeft, headerText, "", "", False, True)
+                    InsertDataIntoPrintSessionList(SessionGlobal._printBankAccountList, PrintSession_Data.SessionLineType.LineType_PrintLeft, headerText, "", "", False, True)
+                End If
             End If
 
             If sessionAccountData.IsFromMultipleSession = False Then

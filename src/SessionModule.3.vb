@@ -647,9 +647,8 @@ Partial Module SessionModule
             dclTotalTSCEcoupon += dclTotalSpecialDiscVAT
         End If
 
-        ' Credit-money payment details appear here only when the payment section above was
-        ' skipped.
-        If SessionGlobal._sessionFormat.SkipPrintPaymentAndSummaryType <> SessionFormat_Data.SkipPrintPaymentType.Print AndAlso SessionGlobal.dtSessionPayByCM.Rows.Count > 0 Then
+        ' Credit-money payment details appear only when payment details are printed.
+        If SessionGlobal._sessionFormat.SkipPrintPaymentAndSummaryType = SessionFormat_Data.SkipPrintPaymentType.Print AndAlso SessionGlobal.dtSessionPayByCM.Rows.Count > 0 Then
             lineText = POSLanguageFunction.GetLanguageText(27, 42, "วิธีการจ่ายเงินที่ค้างชำระ") 'prepare text pay by credit money summary
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, lineText, , , True, True)
             For i = 0 To SessionGlobal.dtSessionPayByCM.Rows.Count - 1

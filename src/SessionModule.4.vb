@@ -174,7 +174,7 @@ Partial Module SessionModule
             If dtSessionStockOnlySummaryOther.Rows.Count > 0 Then
                 selectedStockOnlyListByDocType = dtSessionStockOnlySummaryOther.Select("DocType = " & dtStockOnlyDetail.Rows(i).Item("DocType"))
                 If selectedStockOnlyListByDocType.Length <> 0 Then
-                    PrintText &= GetLanguageText(27, 58, "อื่น ๆ")
+                    PrintText = GetLanguageText(27, 58, "อื่น ๆ")
                     Dim priceText As String = Format(selectedStockOnlyListByDocType(0)("TotalSalePrice"), StringFormat_Price)
                     Dim amountText As String = Format(selectedStockOnlyListByDocType(0)("TotalAmount"), StringFormat_Amount)
                     InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, PrintText, priceText, amountText, False, False) 'ADD ITEM AMOUNT AND PRICE 

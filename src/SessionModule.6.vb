@@ -165,7 +165,7 @@ Partial Module SessionModule
                 PrintValue = Format(subPrice, clsUtilData.StringFormat_Price)
 
                 InsertDataIntoPrintSessionList(_printSessionList, _
-                                               PrintSession_Data.SessionLineType.LineType_PrintLeftRight, _
+                                               PrintSession_Data.SessionLineType.LineType_Print3Column, _
                                                PrintText, PrintValue, PrintAmount, , True)
 
                 PrintText = "Diff Amount"

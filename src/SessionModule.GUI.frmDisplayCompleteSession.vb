@@ -312,7 +312,7 @@ Friend Class frmDisplayCompleteSession
             Case Else
 
                 If clsUtilData.POS2ReceiptAccountType = 2 Then
-                    cboViewReceiptDocType.Items.Add(POSLanguageFunction.GetLanguageText(28, 19, "All Account"))
+                    cboViewReceiptDocType.Items.Add(POSLanguageFunction.GetLanguageText(28, 10, "All Account"))
                     cboViewReceiptDocType.Items.Add(POSLanguageFunction.GetLanguageText(28, 11, "บัญชี A"))
                 Else
                     cboViewReceiptDocType.Items.Add(POSLanguageFunction.GetLanguageText(28, 10, "ทุกบัญชี"))

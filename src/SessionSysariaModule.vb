@@ -165,7 +165,7 @@ Module SessionSysariaModule
         ' replaced with empty ones and the session date is cleared. Nothing from an earlier report
         ' survives. PrepareSessionListForThisSessionSysariaForm then prints nothing, because
         ' dtSessionDetail is empty.
-        If SessionGlobal.dtSummarySession.Rows.Count = 0 And bolHasAllSale = True And SessionGlobal.dtSessionStockOnlySummary.Rows.Count = 0 And bolHasStockOnlySale = True And SessionGlobal.dtSessionRedeemSummary.Rows.Count = 0 And SessionGlobal.dtSessionCashOut.Rows.Count = 0 Then
+        If SessionGlobal.dtSummarySession.Rows.Count = 0 And bolHasAllSale = False And SessionGlobal.dtSessionStockOnlySummary.Rows.Count = 0 And bolHasStockOnlySale = False And SessionGlobal.dtSessionRedeemSummary.Rows.Count = 0 And SessionGlobal.dtSessionCashOut.Rows.Count = 0 Then
             SessionGlobal.ViewSessionDate = Nothing
             SessionGlobal.dtSessionDetail = New DataTable
             SessionGlobal.dtSessionDept = New DataTable

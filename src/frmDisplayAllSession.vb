@@ -162,7 +162,7 @@ Friend Class frmDisplayAllSession
                 cboViewReceiptDocType.Visible = False
 
             Case POS2ReceiptAccountTypeList.TwoReceiptType
-                cboViewReceiptDocType.Items.Add(POSLanguageFunction.GetLanguageText(28, 19, "All Account"))
+                cboViewReceiptDocType.Items.Add(POSLanguageFunction.GetLanguageText(28, 10, "All Account"))
                 cboViewReceiptDocType.Items.Add(POSLanguageFunction.GetLanguageText(28, 11, "บัญชี A"))
                 cboViewReceiptDocType.Visible = True
 
@@ -191,10 +191,15 @@ Friend Class frmDisplayAllSession
             cboSaleStockOnlyViewType.SelectedIndex = VIEWSALESTOCKONLYTYPE_COMBINE
             If cboViewReceiptDocType.Visible = True Then
                 ' With both combos visible they are placed side by side. At designer sizes the
-                ' button ends at 391 + 142 + 8 + 176 + 8 = 725.
+                ' button starts at 391 + 142 + 8 + 176 + 8 = 725, so the box and the form widen to
+                ' hold it.
                 cboSaleStockOnlyViewType.Left = cboViewReceiptDocType.Left + cboViewReceiptDocType.Width + 8
             End If
             xcmdSelectSession.Left = cboSaleStockOnlyViewType.Left + cboSaleStockOnlyViewType.Width + 8
+            If xcmdSelectSession.Right + 8 > grbSearchSessionDate.Width Then
+                Me.Width += xcmdSelectSession.Right + 8 - grbSearchSessionDate.Width
+                grbSearchSessionDate.Width = xcmdSelectSession.Right + 8
+            End If
         Else
             cboSaleStockOnlyViewType.Items.Clear()
             cboSaleStockOnlyViewType.Visible = False

@@ -179,7 +179,7 @@ Friend Class frmDisplayAllSessionFenmeNix
                 cboViewReceiptDocType.Visible = False
             Case Else
                 If FrontUtil.clsUtilData.POS2ReceiptAccountType = 2 Then
-                    cboViewReceiptDocType.Items.Add(GetLanguageText(28, 19, "All Account"))
+                    cboViewReceiptDocType.Items.Add(GetLanguageText(28, 10, "All Account"))
                     cboViewReceiptDocType.Items.Add(GetLanguageText(28, 11, "บัญชี A"))
                 Else
                     cboViewReceiptDocType.Items.Add(GetLanguageText(28, 10, "ทุกบัญชี"))

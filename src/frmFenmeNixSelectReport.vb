@@ -73,17 +73,20 @@ Friend Class frmFenmeNixSelectReport
         Dim frm As New frmDisplayAllSessionFenmeNix(clsVariable, _viewByStaff, _searchComputerID, _sessionForm,
                                                     DisplaySaleAndStockOnlyType.OnlyStockOnlyTransaction)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub xcmdConsolidateSaleNonSale_Click(sender As System.Object, e As System.EventArgs) Handles xcmdConsolidateSaleNonSale.Click
         Dim frm As New frmDisplayAllSessionFenmeNix(clsVariable, _viewByStaff, _searchComputerID, _sessionForm,
                                                     DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub xcmdConsolidateSaleOnly_Click(sender As System.Object, e As System.EventArgs) Handles xcmdConsolidateSaleOnly.Click
         Dim frm As New frmDisplayAllSessionFenmeNix(clsVariable, _viewByStaff, _searchComputerID, _sessionForm,
                                                     DisplaySaleAndStockOnlyType.OnlySaleTransaction)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 End Class

@@ -101,11 +101,11 @@ Friend Class frmInsertSessionMoney
             End If
 
             ' Both buttons run the same OK handler, so Enter validates the same way on either
-            ' layout.
+            ' layout. xcmdOk is hidden, so its handler is called directly.
             If POSComputerProperty("IsTouchScreen") = 1 Then
                 xcmdKeyPadOK.PerformClick()
             Else
-                xcmdOk.PerformClick()
+                xcmdKeyPadOK_ButtonClick(xcmdOk, EventArgs.Empty)
             End If
             Exit Sub
         End If
@@ -244,6 +244,7 @@ Friend Class frmInsertSessionMoney
         ' The two flags are filled by the call in SetControlPropertyInForm, which the constructor
         ' runs before the form can be shown.
         If Not (CheckValidOpenOrCloseSessionAmount(_isOpenSession, _sessionAmount, bolOpenAmountMorethanZero, bolCloseAmountMorethanZero)) Then
+            _sessionAmount = _defaultAmount
             txtPrice.SelectionStart = 0
             txtPrice.SelectionLength = Len(txtPrice.Text)
             txtPrice.Select()
