@@ -80,6 +80,8 @@ Public Class BankAccountTests
         Shift(sessionModule, Sub(s) Sale(s, 2, 1, 200D))
         Dim today = clsUtilData.POSCurrentDate
         BankAccountSQL.UpdateSessionBankAccountDetail(dbUtil, conn, Nothing, 2, 1, 0, 200D, 2, "", 1, "NOW()", 2, "NOW()")
+        ' Another shop keeping its records in the same database.
+        Execute("INSERT INTO SessionBankAccountDetail (AccountID, AccountShopID, AccountDate, AmountInAccount, SessionAccountStatus) VALUES (1, 2, @d, 999, 1)", "@d", today)
 
         Dim found = sessionModule.SearchSessionBankAccountInfo(today, today, 1, "")
         CollectionAssert.AreEqual({100D, 200D}, found.Select(Function(a) a.AmountInAccount).ToArray())
