@@ -303,6 +303,35 @@ Public Class ReportTests
         StringAssert.Contains("Total Sale||500.00", secondSlip)
     End Sub
 
+    <Test>
+    Public Sub SysariaListOfADayWithoutSalesIsEmpty()
+        SetProperty(74, 3)
+        Dim day0 = day1.AddDays(-1)
+        Execute("INSERT INTO Session (SessionID, ComputerID, ProductLevelID, SessionDate, OpenStaffID, CloseStaffID, OpenSessionDateTime, CloseSessionDateTime, IsEndDaySession)
+                   VALUES (9, 1, 1, @d, 1, 1, @d + INTERVAL 8 HOUR, @d + INTERVAL 16 HOUR, 1)", "@d", day0)
+        Assert.AreEqual("", Lines(NewSessionModule().CreateAllSessionInOneDayListForBackOfficeReport(day0, day0, clsUtilData.POSStaffData, DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly)))
+    End Sub
+
+    <Test>
+    Public Sub DeletedOrdersOfTheDayCoverAStillOpenShiftAndLeaveOutHiddenGroups()
+        SetProperty(3, 0, "0,0,0,0,0,0,0,0,1")
+        Dim day0 = day1.AddDays(-1)
+        ' POS-1's shift is still open, with a line deleted at 15:00; POS-2's shift closed at 12:00, with a
+        ' line of a group hidden from the session report deleted at 10:00.
+        Execute("INSERT INTO Session (SessionID, ComputerID, ProductLevelID, SessionDate, OpenStaffID, OpenSessionDateTime) VALUES (9, 1, 1, @d, 1, @d + INTERVAL 8 HOUR);
+                 INSERT INTO Session (SessionID, ComputerID, ProductLevelID, SessionDate, OpenStaffID, CloseStaffID, OpenSessionDateTime, CloseSessionDateTime) VALUES (8, 2, 1, @d, 2, 2, @d + INTERVAL 8 HOUR, @d + INTERVAL 12 HOUR);
+                 INSERT INTO ProductGroup (ProductGroupID, ProductGroupCode, ProductGroupName, DisplayInSession) VALUES (2, 'G2', 'Gifts', 0);
+                 INSERT INTO ProductDept (ProductDeptID, ProductGroupID, ProductDeptName) VALUES (2, 2, 'Sweets');
+                 INSERT INTO Products (ProductID, ProductDeptID, ProductName) VALUES (2, 2, 'Cake');
+                 INSERT INTO FrontFunctionDescription (FrontFunctionID, Description, DisplayInReport, FrontFunctionGroupID) VALUES (27, 'Delete Order', 1, 1);
+                 INSERT INTO HistoryOfChangeDetailSubmitOrder (TransactionID, ComputerID, ProductID, FrontFunctionID, ChangeComputerID, ChangeDateTime, ProductPrice, ChangeAmount)
+                   VALUES (9, 1, 1, 27, 1, @d + INTERVAL 15 HOUR, 60, 1), (8, 2, 2, 27, 2, @d + INTERVAL 10 HOUR, 40, 1)", "@d", day0)
+        AddBill(9, 9, 1, day0, 300, 1)
+        AddBill(8, 8, 2, day0, 100, 1)
+        Dim report = Lines(NewSessionModule().CreateAllSessionInOneDayListForBackOfficeReport(day0, day0, clsUtilData.POSStaffData, DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly))
+        Assert.AreEqual("Delete Order|1|60.00", report.Split(CChar(vbLf)).Single(Function(line) line.StartsWith("Delete Order|")))
+    End Sub
+
     <TestCase(0)>
     <TestCase(3)>
     <TestCase(4)>
