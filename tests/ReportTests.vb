@@ -332,6 +332,20 @@ Public Class ReportTests
         Assert.AreEqual("Delete Order|1|60.00", report.Split(CChar(vbLf)).Single(Function(line) line.StartsWith("Delete Order|")))
     End Sub
 
+    <Test>
+    Public Sub StockOnlyOtherItemsPrintUnderTheirOwnLabel()
+        Execute("UPDATE ProductLevel SET PrintStockOnlyInSession = 1; INSERT INTO PaymentTypeMaterialDocument (PayTypeID, SaleDocumentTypeID) VALUES (1, 1)")
+        POSHost.LoadHostState(dbUtil, conn)
+        Dim day0 = day1.AddDays(-1)
+        Execute("INSERT INTO Session (SessionID, ComputerID, ProductLevelID, SessionDate, OpenStaffID, CloseStaffID, OpenSessionDateTime, CloseSessionDateTime) VALUES (9, 1, 1, @d, 1, 1, @d + INTERVAL 8 HOUR, @d + INTERVAL 12 HOUR)", "@d", day0)
+        AddBill(8, 9, 1, day0, 100, 1)
+        AddBill(9, 9, 1, day0, 40, 1, status:=11)
+        Execute("INSERT INTO OrderDetail (TransactionID, ComputerID, OrderDetailID, ProductID, OtherFoodName, Amount) VALUES (9, 1, 2, 0, 'Ice', 2);
+                 INSERT INTO OrderDiscountDetail (TransactionID, ComputerID, OrderDetailID, TotalPrice, SalePrice, TotalRetailPrice) VALUES (9, 1, 2, 10, 10, 10)")
+        Dim report = Lines(NewSessionModule().CreateAllSessionInOneDayListForBackOfficeReport(day0, day0, clsUtilData.POSStaffData, DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly))
+        StringAssert.Contains("เงินสด : ||" & vbLf & "Food|1|40.00" & vbLf & "อื่น ๆ|2|10.00" & vbLf & "Total เงินสด|3|50.00", report)
+    End Sub
+
     <TestCase(0)>
     <TestCase(3)>
     <TestCase(4)>
