@@ -307,10 +307,9 @@ Partial Module SessionModule
                                 dr(row)("VoidManualQRPaymentAmount") = 0
                             End If
 
-                            ' The amount is assigned, not summed. When several rows match one
-                            ' computer, the last row's value is kept. The branch below sums
-                            ' every row instead.
-                            cashInDrawerDetail.PTTVoidManualQRPayment = dr(row)("VoidManualQRPaymentAmount")
+                            ' Every row of the computer is summed, as the branch below sums
+                            ' every row.
+                            cashInDrawerDetail.PTTVoidManualQRPayment += dr(row)("VoidManualQRPaymentAmount")
                         Next
                     End If
                 Else

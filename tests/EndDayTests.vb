@@ -189,13 +189,15 @@ Public Class EndDayTests
 
     ' Per-computer cash drawer (format option 2) with the loyalty feature's voided manual QR
     ' payments: POS-1 opens 1000, closes 950 (last shift), expects 1000 + 850 + 120; POS-2 opens
-    ' 200, sells 60 cash, had 15 QR voided and counts 265.
+    ' 200, sells 60 cash, had 15 QR voided by hand and a 10 QR payment voided, and counts 265.
     <Test>
     Public Sub EndDayCashDrawerPerComputerWithLoyalty()
         AddDay(clsUtilData.POSCurrentDate, True)
         AddShift(1, 2, clsUtilData.POSCurrentDate, 200, 265, True)
         AddBill(6, 1, 2, clsUtilData.POSCurrentDate, 2, 60, 1, 60)
         Execute("INSERT INTO EDC_PaymentInfo (VoidSessionID, VoidSessionComputerID, IsManualVoid, PaymentAmount) VALUES (1, 2, 1, 15)")
+        AddBill(7, 1, 2, clsUtilData.POSCurrentDate, 5, 10)
+        Execute("INSERT INTO PayDetail (TransactionID, ComputerID, PayTypeID, Amount, SmartCardID, CreditCardType) VALUES (7, 2, 2, 10, 13, 2)")
         SetProperty(3, 0, "0,2")
         clsUtilData.POSPTTProperty.HasLoyaltyFeature = True
         Dim sessionModule = NewSessionModule()
@@ -205,7 +207,7 @@ Public Class EndDayTests
         StringAssert.Contains("สรุปเงินในลิ้นชัก : POS-1", text)
         StringAssert.Contains("Short/Over||-1,020.00", text)
         StringAssert.Contains("สรุปเงินในลิ้นชัก : POS-2", text)
-        StringAssert.Contains("Short/Over||20.00", text)
+        StringAssert.Contains("Short/Over||30.00", text)
     End Sub
 
     <Test>
