@@ -339,9 +339,9 @@ Partial Class POSSessionSQL
         End If
 
         If productGroupIDNotIn <> "" Then
-            firstPartResult = " INNER JOIN Products p ON hp.ProductID = p.ProductID " & _
-            " INNER JOIN ProductDept pd ON p.ProductDeptID = pd.ProductDeptID AND pd.ProductGroupID NOT IN " & _
-            "(" & productGroupIDNotIn & ") "
+            firstPartResult = " AND hp.ProductID NOT IN (Select p.ProductID From Products p, ProductDept pd " & _
+            " Where p.ProductDeptID = pd.ProductDeptID AND pd.ProductGroupID IN " & _
+            "(" & productGroupIDNotIn & ")) "
         Else
             firstPartResult = ""
         End If

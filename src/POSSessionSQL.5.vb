@@ -185,10 +185,10 @@ Partial Friend Class POSSessionSQL
                " INNER JOIN OrderDiscountDetail odd" & _
                " ON od.OrderDetailID = odd.OrderDetailID AND od.TransactionID = odd.TransactionID AND " & _
                 "   od.ComputerID = odd.ComputerID " & _
-                " INNER JOIN Products p ON od.ProductID = p.ProductID " & _
-                " INNER JOIN ProductDept pd ON pd.ProductDeptID = p.ProductDeptID" & _
-                " AND pd.ProductGroupID NOT IN (" & productGroupIDNotIn & ") " & _
-               " Where  od.OrderStatusID IN (1,5) AND " & _
+                " LEFT OUTER JOIN Products p ON od.ProductID = p.ProductID " & _
+                " LEFT OUTER JOIN ProductDept pd ON pd.ProductDeptID = p.ProductDeptID" & _
+                " AND pd.ProductGroupID IN (" & productGroupIDNotIn & ") " & _
+               " Where pd.ProductDeptID IS NULL AND od.OrderStatusID IN (1,5) AND " & _
                 "   od.ProductSetType NOT IN (-1,-3) " & _
                 " Group by pt.SessionID, pt.SessionComputerID "
         End If
