@@ -52,6 +52,11 @@ Public Class ReportTests
         Return String.Join(vbLf, list.Select(Function(line) String.Join("|", line.LeftText, line.CenterText, line.RightText)))
     End Function
 
+    ' J17: the back-office list of sales and stock-only over the days, as text.
+    Private Function BackOfficeList(ByVal fromDay As Date, ByVal toDay As Date) As String
+        Return Lines(NewSessionModule().CreateAllSessionInOneDayListForBackOfficeReport(fromDay, toDay, clsUtilData.POSStaffData, DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly))
+    End Function
+
     <Test>
     Public Sub SearchCompleteSessionListsThisComputersShiftsShowsAndPrintsTheChosenOne()
         Dim found, selected, doubleClicked As String
@@ -309,27 +314,26 @@ Public Class ReportTests
         Dim day0 = day1.AddDays(-1)
         Execute("INSERT INTO Session (SessionID, ComputerID, ProductLevelID, SessionDate, OpenStaffID, CloseStaffID, OpenSessionDateTime, CloseSessionDateTime, IsEndDaySession)
                    VALUES (9, 1, 1, @d, 1, 1, @d + INTERVAL 8 HOUR, @d + INTERVAL 16 HOUR, 1)", "@d", day0)
-        Assert.AreEqual("", Lines(NewSessionModule().CreateAllSessionInOneDayListForBackOfficeReport(day0, day0, clsUtilData.POSStaffData, DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly)))
+        Assert.AreEqual("", BackOfficeList(day0, day0))
     End Sub
 
     <Test>
     Public Sub DeletedOrdersOfTheDayCoverAStillOpenShiftAndLeaveOutHiddenGroups()
         SetProperty(3, 0, "0,0,0,0,0,0,0,0,1")
         Dim day0 = day1.AddDays(-1)
-        ' POS-1's shift is still open, with a line deleted at 15:00; POS-2's shift closed at 12:00, with a
+        ' POS-1's shift is still open, with a line deleted at 17:00; POS-2's shift closed at 16:00, with a
         ' line of a group hidden from the session report deleted at 10:00.
+        AddShift(8, 2, day0, 100, 1)
         Execute("INSERT INTO Session (SessionID, ComputerID, ProductLevelID, SessionDate, OpenStaffID, OpenSessionDateTime) VALUES (9, 1, 1, @d, 1, @d + INTERVAL 8 HOUR);
-                 INSERT INTO Session (SessionID, ComputerID, ProductLevelID, SessionDate, OpenStaffID, CloseStaffID, OpenSessionDateTime, CloseSessionDateTime) VALUES (8, 2, 1, @d, 2, 2, @d + INTERVAL 8 HOUR, @d + INTERVAL 12 HOUR);
                  INSERT INTO ProductGroup (ProductGroupID, ProductGroupCode, ProductGroupName, DisplayInSession) VALUES (2, 'G2', 'Gifts', 0);
                  INSERT INTO ProductDept (ProductDeptID, ProductGroupID, ProductDeptName) VALUES (2, 2, 'Sweets');
                  INSERT INTO Products (ProductID, ProductDeptID, ProductName) VALUES (2, 2, 'Cake');
                  INSERT INTO FrontFunctionDescription (FrontFunctionID, Description, DisplayInReport, FrontFunctionGroupID) VALUES (27, 'Delete Order', 1, 1);
                  INSERT INTO HistoryOfChangeDetailSubmitOrder (TransactionID, ComputerID, ProductID, FrontFunctionID, ChangeComputerID, ChangeDateTime, ProductPrice, ChangeAmount)
-                   VALUES (9, 1, 1, 27, 1, @d + INTERVAL 15 HOUR, 60, 1), (8, 2, 2, 27, 2, @d + INTERVAL 10 HOUR, 40, 1)", "@d", day0)
+                   VALUES (9, 1, 1, 27, 1, @d + INTERVAL 17 HOUR, 60, 1), (8, 2, 2, 27, 2, @d + INTERVAL 10 HOUR, 40, 1)", "@d", day0)
         AddBill(9, 9, 1, day0, 300, 1)
-        AddBill(8, 8, 2, day0, 100, 1)
-        Dim report = Lines(NewSessionModule().CreateAllSessionInOneDayListForBackOfficeReport(day0, day0, clsUtilData.POSStaffData, DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly))
-        Assert.AreEqual("Delete Order|1|60.00", report.Split(CChar(vbLf)).Single(Function(line) line.StartsWith("Delete Order|")))
+        Dim report = BackOfficeList(day0, day0)
+        Assert.AreEqual({"Delete Order|1|60.00"}, report.Split(CChar(vbLf)).Where(Function(line) line.StartsWith("Delete Order|")).ToArray())
     End Sub
 
     <Test>
@@ -337,12 +341,11 @@ Public Class ReportTests
         Execute("UPDATE ProductLevel SET PrintStockOnlyInSession = 1; INSERT INTO PaymentTypeMaterialDocument (PayTypeID, SaleDocumentTypeID) VALUES (1, 1)")
         POSHost.LoadHostState(dbUtil, conn)
         Dim day0 = day1.AddDays(-1)
-        Execute("INSERT INTO Session (SessionID, ComputerID, ProductLevelID, SessionDate, OpenStaffID, CloseStaffID, OpenSessionDateTime, CloseSessionDateTime) VALUES (9, 1, 1, @d, 1, 1, @d + INTERVAL 8 HOUR, @d + INTERVAL 12 HOUR)", "@d", day0)
-        AddBill(8, 9, 1, day0, 100, 1)
-        AddBill(9, 9, 1, day0, 40, 1, status:=11)
-        Execute("INSERT INTO OrderDetail (TransactionID, ComputerID, OrderDetailID, ProductID, OtherFoodName, Amount) VALUES (9, 1, 2, 0, 'Ice', 2);
-                 INSERT INTO OrderDiscountDetail (TransactionID, ComputerID, OrderDetailID, TotalPrice, SalePrice, TotalRetailPrice) VALUES (9, 1, 2, 10, 10, 10)")
-        Dim report = Lines(NewSessionModule().CreateAllSessionInOneDayListForBackOfficeReport(day0, day0, clsUtilData.POSStaffData, DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly))
+        AddShift(9, 1, day0, 100, 1)
+        AddBill(10, 9, 1, day0, 40, 1, status:=11)
+        Execute("INSERT INTO OrderDetail (TransactionID, ComputerID, OrderDetailID, ProductID, OtherFoodName, Amount) VALUES (10, 1, 2, 0, 'Ice', 2);
+                 INSERT INTO OrderDiscountDetail (TransactionID, ComputerID, OrderDetailID, TotalPrice, SalePrice, TotalRetailPrice) VALUES (10, 1, 2, 10, 10, 10)")
+        Dim report = BackOfficeList(day0, day0)
         StringAssert.Contains("เงินสด : ||" & vbLf & "Food|1|40.00" & vbLf & "อื่น ๆ|2|10.00" & vbLf & "Total เงินสด|3|50.00", report)
     End Sub
 
@@ -351,7 +354,7 @@ Public Class ReportTests
     <TestCase(4)>
     Public Sub BackOfficeListCoversTheWholeDateRange(ByVal format As Integer)
         SetProperty(74, format)
-        Dim report = Lines(NewSessionModule().CreateAllSessionInOneDayListForBackOfficeReport(day1, day2, clsUtilData.POSStaffData, DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly))
+        Dim report = BackOfficeList(day1, day2)
         StringAssert.Contains(day1.ToString("dd/MM/yyyy"), report)
         StringAssert.Contains("|1,100.00", report)
         StringAssert.DoesNotContain("|400.00", report)
