@@ -40,23 +40,23 @@ Friend Class FrmDisplayCurrentSale
 
     Private Sub FrmDisplayCurrentSale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim viewSaleOnlyType As DisplaySaleAndStockOnlyType
+        Dim saleStockOnlyViewType As DisplaySaleAndStockOnlyType
         ' Form 8 shows sale and stock-only together, as its close slip does.
-        If SessionFormForDisplay(clsVariable, SessionGlobal.DisplaySessionType.CurrentSession) = 8 Then
-            viewSaleOnlyType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
+        If SessionFormForDisplay(clsVariable, SessionGlobal.DisplaySessionType.CurrentSession) = SessionGlobal.SESSIONFORM_FENMENIX Then
+            saleStockOnlyViewType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
         Else
-            viewSaleOnlyType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly
+            saleStockOnlyViewType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly
         End If
 
         Dim sSessionDate As String = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(POSSessionSQL.GetSessionDateForThisSession(clsVariable.POSDBUtil, clsVariable.POSConn, _currentSessionID, _currentSessionComputerID))
 
-        SetSessionDetailIntoDataTableAndCashInDrawer(clsVariable, _currentSessionID, _currentSessionComputerID, "", "", ViewReceiptAccountType.AllAccount, SessionGlobal.DisplaySessionType.CurrentSession, viewSaleOnlyType, "")
+        SetSessionDetailIntoDataTableAndCashInDrawer(clsVariable, _currentSessionID, _currentSessionComputerID, "", "", ViewReceiptAccountType.AllAccount, SessionGlobal.DisplaySessionType.CurrentSession, saleStockOnlyViewType, "")
 
-        PrepareSessionListForThisSession(clsVariable, sSessionDate, _sessionStaff, _sessionStaff, ViewReceiptAccountType.AllAccount, SessionGlobal.DisplaySessionType.CurrentSession, viewSaleOnlyType, False)
+        PrepareSessionListForThisSession(clsVariable, sSessionDate, _sessionStaff, _sessionStaff, ViewReceiptAccountType.AllAccount, SessionGlobal.DisplaySessionType.CurrentSession, saleStockOnlyViewType, False)
 
         PrepareBankAccountInformationForThisSession(clsVariable, _sessionStaff)
 
-        DisplaySummarySessionFromSessionArrayListIntoListView(clsVariable, lblSessionHeader, lvwSaleInSession, _sessionStaff, ViewReceiptAccountType.AllAccount, SessionGlobal.DisplaySessionType.CurrentSession, viewSaleOnlyType, False)
+        DisplaySummarySessionFromSessionArrayListIntoListView(clsVariable, lblSessionHeader, lvwSaleInSession, _sessionStaff, ViewReceiptAccountType.AllAccount, SessionGlobal.DisplaySessionType.CurrentSession, saleStockOnlyViewType, False)
 
     End Sub
 

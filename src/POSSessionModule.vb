@@ -38,7 +38,7 @@ Public Class POSSessionModule
 
         ' Property 74 value 99 makes the close and end-day flows skip the copy dialog and print
         ' nothing. Open-amount slips and reprints do not check this flag.
-        If GetProgramPropertyValue(POSProgramPropertyList, 74, 0) = 99 Then
+        If GetProgramPropertyValue(POSProgramPropertyList, 74, 0) = SESSIONFORM_NOTPRINTREPORT Then
             _isPrintSessionToPrinter = False
         Else
             _isPrintSessionToPrinter = True
@@ -111,7 +111,7 @@ Public Class POSSessionModule
         Dim sessionFormID As Integer = SessionFormForDisplay(clsVariable, DisplaySessionType.AllSessionInOneDay)
 
         Select Case sessionFormID
-            Case 8
+            Case SESSIONFORM_FENMENIX
                 Dim dialog As New frmFenmeNixSelectReport(clsVariable, viewByStaff, searchSessionComputerID, sessionFormID)
                 dialog.ShowDialog()
 
@@ -136,13 +136,11 @@ Public Class POSSessionModule
                                                                     ByVal viewByStaff As Data_StaffDetail, _
                                                                     ByVal saleAndStockOnlyType As DisplaySaleAndStockOnlyType) As List(Of PrintSession_Data)
 
-        Dim resultList As New List(Of PrintSession_Data)
-
         Dim sessionFormID As Integer = SessionFormForDisplay(clsVariable, DisplaySessionType.AllSessionInOneDay)
         Dim mysqlStartSessionDate As String = FormatDateForMySQL(startSessionDate)
         Dim mysqlEndSessionDate As String = FormatDateForMySQL(endSessionDate)
 
-        Dim endDayStaffData As Data_StaffDetail = SetEndDayStaffData(clsVariable, mysqlEndSessionDate)
+        Dim endDayStaffData As Data_StaffDetail = GetEndDayStaffData(clsVariable, mysqlEndSessionDate)
 
         '//Set Detail for Sale Overall
         SetSessionDetailIntoDataTableAndCashInDrawer(clsVariable, 0, 0, mysqlStartSessionDate, mysqlEndSessionDate, ViewReceiptAccountType.AllAccount, DisplaySessionType.AllSessionInOneDay, saleAndStockOnlyType, "")
@@ -152,9 +150,7 @@ Public Class POSSessionModule
 
         '\--End
 
-        resultList = _printSessionList
-
-        Return resultList
+        Return _printSessionList
 
     End Function
 
@@ -168,11 +164,11 @@ Public Class POSSessionModule
                                          ByVal receiptAccountType As ViewReceiptAccountType)
 
         '//Get the Session Form ID for display All Session In Any Shop
-        Dim sessionFromID As Integer = SessionFormForDisplay(clsVariable, DisplaySessionType.AllSessionInOneDay)
+        Dim sessionFormID As Integer = SessionFormForDisplay(clsVariable, DisplaySessionType.AllSessionInOneDay)
         Dim saleAndStockOnlyType As DisplaySaleAndStockOnlyType
 
-        Select Case sessionFromID
-            Case 8
+        Select Case sessionFormID
+            Case SESSIONFORM_FENMENIX
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
             Case Else
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly
@@ -180,7 +176,7 @@ Public Class POSSessionModule
 
         Dim mysqlCurrentSaleDate As String = FormatDateForMySQL(saleDate)
         Dim endDaySessionType As DisplaySessionType = DisplaySessionType.EndDay
-        Dim endDayStaffData As Data_StaffDetail = SetEndDayStaffData(clsVariable, mysqlCurrentSaleDate)
+        Dim endDayStaffData As Data_StaffDetail = GetEndDayStaffData(clsVariable, mysqlCurrentSaleDate)
 
 
         '//Set Detail for Sale Overall for the EndDay
@@ -477,7 +473,7 @@ Public Class POSSessionModule
         Dim saleAndStockOnlyType As DisplaySaleAndStockOnlyType
 
         Select Case sessionFormID
-            Case 8
+            Case SESSIONFORM_FENMENIX
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
             Case Else
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly
@@ -500,7 +496,7 @@ Public Class POSSessionModule
                 If isCloseSessionForEndDay Then
                     '//If Yes then check again if SessionFor End Day first
                     Select Case sessionFormID
-                        Case 6
+                        Case SESSIONFORM_MELVILOR
                             '//Then, we will display the frmMelvilorSessionDailyDetail form to confirm the result first
                             Dim sessionDailyDetailDialog As New frmMelvilorSessionDailyDetail(clsVariable, clsUtilData.POSCurrentSessionDate, closeStaff.iStaffID)
                             sessionDailyDetailDialog.ShowDialog()
@@ -525,7 +521,7 @@ Public Class POSSessionModule
 
 
         '//---Create Account Data (Only for Shop Has Account Feature)
-        If clsUtilData.POSShopProperty("HasBankAccountFeature") = 1 Then
+        If clsUtilData.POSShopProperty("HasBankAccountFeature") = BANKACCOUNT_BYSESSION Then
             ' This runs before the empty-session and print-error exits below, so the account
             ' records stay in place when those exits return False.
             ManageAccountDataInSession(clsVariable, currentSessionID, currentSessionComputerID, clsUtilData.POSCurrentDate)
@@ -780,7 +776,7 @@ Public Class POSSessionModule
             Case 0
                 'Do Nothing
 
-            Case 1
+            Case BANKACCOUNT_BYSESSION
                 Dim dtSessionList As DataTable = POSSessionSQL.ListNotCloseYesterdaySessionForComputer(clsVariable.POSDBUtil, clsVariable.POSConn, comID, currentDate)
                 For i As Integer = 0 To dtSessionList.Rows.Count - 1
                     If Not IsDBNull(dtSessionList.Rows(i).Item("SessionDate")) Then
@@ -788,7 +784,7 @@ Public Class POSSessionModule
                     End If
                 Next
 
-            Case 2
+            Case BANKACCOUNT_BYENDDAY
                 Dim dtSessionList As DataTable = POSSessionSQL.ListNotCloseYesterdaySessionEndDayForShop(clsVariable.POSDBUtil, clsVariable.POSConn, shopID, currentDate)
 
                 For i As Integer = 0 To dtSessionList.Rows.Count - 1
@@ -831,7 +827,7 @@ Public Class POSSessionModule
 
 
         '//---Create Account Data (Only for All Shop)
-        If clsUtilData.POSShopProperty("HasBankAccountFeature") = 2 Then
+        If clsUtilData.POSShopProperty("HasBankAccountFeature") = BANKACCOUNT_BYENDDAY Then
             ' This uses clsUtilData.POSCurrentDate, not the sessionDate parameter.
             ManageAccountDataInSession(clsVariable, 0, 0, clsUtilData.POSCurrentDate)
         End If
@@ -849,7 +845,7 @@ Public Class POSSessionModule
 
 
         Select Case sessionFormID
-            Case 8
+            Case SESSIONFORM_FENMENIX
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
             Case Else
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly
@@ -973,7 +969,7 @@ Public Class POSSessionModule
             ' Property 74 values 3 and 4 print both the sale-by-product and payment-note reports.
             ' Any other value prints sale-by-product only when the session format asks for it. The
             ' reports cover POSCurrentSessionDate, not the sessionDate parameter.
-            Case 3, 4
+            Case SESSIONFORM_SYSARIA, SESSIONFORM_OISHIBUFFET
 
                 '//Insert line "SaleByProduct" and "PaymentNote" report
                 Dim reportModule As New POSFrontReport.POSDisplayFrontReport(clsVariable.POSDBUtil, clsVariable.POSConn, closeStaff)
@@ -1155,7 +1151,7 @@ Public Class POSSessionModule
         Dim sessionFormID As Integer = SessionFormForDisplay(clsVariable, DisplaySessionType.CloseSession)
         Dim saleAndStockOnlyType As DisplaySaleAndStockOnlyType
         Select Case sessionFormID
-            Case 8
+            Case SESSIONFORM_FENMENIX
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
             Case Else
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly
@@ -1185,7 +1181,7 @@ Public Class POSSessionModule
             If IsDBNull(dtYesterdaySession.Rows(i).Item("CloseSessionDateTime")) Then
 
                 '//---Create Account Data (Only for Shop Has Account Feature)
-                If clsUtilData.POSShopProperty("HasBankAccountFeature") = 1 Then
+                If clsUtilData.POSShopProperty("HasBankAccountFeature") = BANKACCOUNT_BYSESSION Then
                     ManageAccountDataInSession(clsVariable, CInt(dtYesterdaySession.Rows(i).Item("SessionID")), CInt(dtYesterdaySession.Rows(i).Item("ComputerID")), sessionDate)
                 End If
 
@@ -1201,7 +1197,7 @@ Public Class POSSessionModule
         Next
         '\--End
         '//Check the Database property "HasAccountFeature"
-        If clsUtilData.POSShopProperty("HasBankAccountFeature") = 2 Then
+        If clsUtilData.POSShopProperty("HasBankAccountFeature") = BANKACCOUNT_BYENDDAY Then
             ManageAccountDataInSession(clsVariable, 0, 0, sessionDate)
         End If
 
@@ -1247,7 +1243,7 @@ Public Class POSSessionModule
         Dim closeSessionFormID As Integer = SessionFormForDisplay(clsVariable, DisplaySessionType.CloseSession)
         Dim saleAndStockOnlyType As DisplaySaleAndStockOnlyType
         Select Case closeSessionFormID
-            Case 8
+            Case SESSIONFORM_FENMENIX
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
             Case Else
                 saleAndStockOnlyType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly

@@ -274,9 +274,9 @@ Public Class SessionEndDayProperty_Data
             propertyText = GetPropertyTextValueFromArray(propertySplit, PROPERTY_CHECKSTOCKBEFOREENDDAY, "")
             nValue = GetValueFromPropertyText(propertyText, 0)
             Select Case nValue
-                Case 1
+                Case CHECKSTOCKCOUNT_CHECKSTOCK
                     nReturn.CheckStockCountBeforeEndDayType = StockCountBeforeEndDayType.CheckStockCount
-                Case 2
+                Case CHECKSTOCKCOUNT_AUTOCREATESTOCK
                     nReturn.CheckStockCountBeforeEndDayType = StockCountBeforeEndDayType.AutoCreateStockCount
                 Case Else
                     nReturn.CheckStockCountBeforeEndDayType = StockCountBeforeEndDayType.None

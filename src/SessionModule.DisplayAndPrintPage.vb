@@ -33,7 +33,7 @@ Partial Module SessionModule
 
         Dim i As Integer
         Dim pSession As PrintSession_Data
-        Dim fIdx As Integer
+        Dim sessionForm As Integer
         Dim szHeader As String
         Dim szLeft As String
         Dim szRight As String
@@ -42,7 +42,7 @@ Partial Module SessionModule
 
         Dim isHasOtherPayTypeAmount As Boolean
 
-        fIdx = SessionFormForDisplay(clsVariable, displayType)
+        sessionForm = SessionFormForDisplay(clsVariable, displayType)
 
         lvwSessionDetail.Items.Clear()
 
@@ -60,7 +60,7 @@ Partial Module SessionModule
 
         ' Session_CompleteSession skips the "no sales yet" early exit, so the full header is
         ' always built for that form even when every source table is empty.
-        Select Case fIdx
+        Select Case sessionForm
             Case ComputerSwitch.eComputerTerminal.Session_CompleteSession
             Case Else
                 ' Both the summary table and the cash-out table must be empty, and no other
@@ -281,10 +281,10 @@ Partial Module SessionModule
 
     Friend Sub PrepareSessionListForOpenSessionAmount(ByVal clsVariable As ClassGlobalVariable, _
     ByVal sessionID As Integer, ByVal sessionComputerID As Integer, ByVal shopID As Integer)
-        Dim szshopName As String
+        Dim szLineText As String
         Dim szLabelText As String
         Dim dtOpenSessionAmount As DataTable
-        Dim dtReceiptHeader As DataTable
+        Dim dtReceiptHeaderFooter As DataTable
         Dim i As Integer
 
 
@@ -296,20 +296,20 @@ Partial Module SessionModule
 
         If dtOpenSessionAmount.Rows.Count = 0 Then Exit Sub
 
-        dtReceiptHeader = POSUtilSQL.GetReceiptHeaderOrFooter(clsVariable.POSDBUtil, clsVariable.POSConn, shopID, POSUtilTypeClass.PrintReceiptDetailType.OpenSessionAmountHeader)
-        For i = 0 To dtReceiptHeader.Rows.Count - 1
+        dtReceiptHeaderFooter = POSUtilSQL.GetReceiptHeaderOrFooter(clsVariable.POSDBUtil, clsVariable.POSConn, shopID, POSUtilTypeClass.PrintReceiptDetailType.OpenSessionAmountHeader)
+        For i = 0 To dtReceiptHeaderFooter.Rows.Count - 1
             ' Header rows with a null TextInLine are skipped without leaving a blank line.
-            If IsDBNull(dtReceiptHeader.Rows(i).Item("TextInLine")) Then
+            If IsDBNull(dtReceiptHeaderFooter.Rows(i).Item("TextInLine")) Then
             Else
-                szshopName = dtReceiptHeader.Rows(i).Item("TextInLine")
+                szLineText = dtReceiptHeaderFooter.Rows(i).Item("TextInLine")
 
-                InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", szshopName, False, False)
+                InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", szLineText, False, False)
             End If
         Next
         ' The shop name is always printed, after any configured header lines.
-        szshopName = dtOpenSessionAmount.Rows(0)("ShopName")
+        szLineText = dtOpenSessionAmount.Rows(0)("ShopName")
 
-        InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", szshopName, False, False)
+        InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", szLineText, False, False)
 
         ' One row means the drawer amount was never edited; more rows switch the labels to their
         ' edit wording.
@@ -351,10 +351,10 @@ Partial Module SessionModule
             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, szLabelText, Format(dtOpenSessionAmount.Rows(0)("SessionAmount"), clsUtilData.StringFormat_Price), "", False, False)
         End If
 
-        dtReceiptHeader = POSUtilSQL.GetReceiptHeaderOrFooter(clsVariable.POSDBUtil, clsVariable.POSConn, shopID, POSUtilTypeClass.PrintReceiptDetailType.OpenSessionAmountFooter)
+        dtReceiptHeaderFooter = POSUtilSQL.GetReceiptHeaderOrFooter(clsVariable.POSDBUtil, clsVariable.POSConn, shopID, POSUtilTypeClass.PrintReceiptDetailType.OpenSessionAmountFooter)
         ' Without configured footer rows, three blank lines, a rule and a signature caption are
         ' printed as the default footer.
-        If dtReceiptHeader.Rows.Count = 0 Then
+        If dtReceiptHeaderFooter.Rows.Count = 0 Then
             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine, "", "", "", False, False)
             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine, "", "", "", False, False)
             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine, "", "", "", False, False)
@@ -362,12 +362,12 @@ Partial Module SessionModule
             szLabelText = POSLanguageFunction.GetLanguageText(27, 144, "Signature")
             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", szLabelText, False, False)
         Else
-            For i = 0 To dtReceiptHeader.Rows.Count - 1
-                If IsDBNull(dtReceiptHeader.Rows(i).Item("TextInLine")) Then
+            For i = 0 To dtReceiptHeaderFooter.Rows.Count - 1
+                If IsDBNull(dtReceiptHeaderFooter.Rows(i).Item("TextInLine")) Then
                 Else
-                    szshopName = dtReceiptHeader.Rows(i).Item("TextInLine")
+                    szLineText = dtReceiptHeaderFooter.Rows(i).Item("TextInLine")
 
-                    InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", szshopName, False, False)
+                    InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", szLineText, False, False)
                 End If
             Next
 
@@ -379,7 +379,7 @@ Partial Module SessionModule
     ''' When no end-day staff row is found, an empty Data_StaffDetail is returned. Callers check
     ''' szStaffFirstName for "" to tell that no staff was found.
     ''' </summary>
-    Friend Function SetEndDayStaffData(ByVal clsVariable As ClassGlobalVariable, ByVal sessionDate As String) As Data_StaffDetail
+    Friend Function GetEndDayStaffData(ByVal clsVariable As ClassGlobalVariable, ByVal sessionDate As String) As Data_StaffDetail
         Dim dtSessionEndStaffDetail As DataTable
         Dim sessionEndStaff As Data_StaffDetail
         sessionEndStaff = New Data_StaffDetail

@@ -25,20 +25,20 @@ Partial Module SessionModule
         SessionFormForDisplay = pRoMiSeProgramProperty.ProgramPropertyFunction.GetProgramPropertyValue(FrontUtil.clsUtilData.POSProgramPropertyList, 74, 0)
 
         Select Case SessionFormForDisplay
-            Case 2, _
-                3, _
-                4, _
-                5, _
-                6, _
-                7, _
-                8, _
-                9
+            Case SESSIONFORM_TELRALIX, _
+                SESSIONFORM_SYSARIA, _
+                SESSIONFORM_OISHIBUFFET, _
+                SESSIONFORM_OBVEDOR, _
+                SESSIONFORM_MELVILOR, _
+                SESSIONFORM_MELDEMEX, _
+                SESSIONFORM_FENMENIX, _
+                SESSIONFORM_CASHDETAILONLY
 
                 'Do nothing
 
             Case Else
                 ' Any unrecognized setting value falls back to the default list, 0.
-                SessionFormForDisplay = 0
+                SessionFormForDisplay = SESSIONFORM_DEFAULT
 
         End Select
 

@@ -113,7 +113,7 @@ Friend Class frmDisplayAllSession
         Dim dateStringForSearch As String = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpSessionDate.Value.Date)
         ' The same date string is passed as both start and end, so the search covers exactly one
         ' day.
-        Dim endDayStaff As Data_StaffDetail = SessionModule.SetEndDayStaffData(clsVariable, dateStringForSearch)
+        Dim endDayStaff As Data_StaffDetail = SessionModule.GetEndDayStaffData(clsVariable, dateStringForSearch)
 
         Dim payTypeCodeDisplay2ndEndDay As String = ""
         If chkDisplay2ndEndDay.Checked = True Then
@@ -139,7 +139,7 @@ Friend Class frmDisplayAllSession
         xcmdPrintSelectSession.Enabled = True
     End Sub
 
-    Private Sub frmDisplayCompleteSession_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDisplayAllSession_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         dtpSessionDate.Format = DateTimePickerFormat.Custom
         dtpSessionDate.CustomFormat = StringFormat_Date
@@ -182,7 +182,7 @@ Friend Class frmDisplayAllSession
         cboViewReceiptDocType.SelectedIndex = VIEWRECEIPT_ALLACCOUNT
 
 
-        If _sessionForm = 8 Then
+        If _sessionForm = SESSIONFORM_FENMENIX Then
             cboSaleStockOnlyViewType.Visible = True
             cboSaleStockOnlyViewType.Items.Clear()
             cboSaleStockOnlyViewType.Items.Add(POSLanguageFunction.GetLanguageText(28, 19, "Sale and Non Sale"))

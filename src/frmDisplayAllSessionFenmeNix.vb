@@ -52,12 +52,11 @@ Friend Class frmDisplayAllSessionFenmeNix
 
         ' The design size of 768 by 736 is scaled to the screen resolution before the controls
         ' inside are scaled.
-        Dim tmpSize As New System.Drawing.Size(FORM_WIDTH, FORM_HEIGHT)
-        Me.Size = AdjustForm.AdjustSizeByScreenResolution(tmpSize)
+        Me.Size = AdjustForm.AdjustSizeByScreenResolution(New System.Drawing.Size(FORM_WIDTH, FORM_HEIGHT))
 
-        clsAdjustFormAndControl.AdjustForm.AdjustControlByScreenResolution(CType(Me, Control))
-        clsAdjustFormAndControl.AdjustForm.AdjustControlByScreenResolution(CType(Me.grbSearchSessionDate, Control))
-        clsAdjustFormAndControl.AdjustForm.AdjustControlByScreenResolution(CType(Me.grbSelectedSessionDetail, Control))
+        clsAdjustFormAndControl.AdjustForm.AdjustControlByScreenResolution(Me)
+        clsAdjustFormAndControl.AdjustForm.AdjustControlByScreenResolution(Me.grbSearchSessionDate)
+        clsAdjustFormAndControl.AdjustForm.AdjustControlByScreenResolution(Me.grbSelectedSessionDetail)
         clsAdjustFormAndControl.AdjustForm.AdjustColumnInListviewByScreenResolution(Me.lvwSaleInSession)
     End Sub
 
@@ -95,19 +94,19 @@ Friend Class frmDisplayAllSessionFenmeNix
         lvwSaleInSession.Items.Clear()
         lblSessionHeader.Text = ""
 
-        Dim viewAllAccountType As ViewReceiptAccountType
+        Dim receiptAccountType As ViewReceiptAccountType
         ' The combo's item order must match the VIEWRECEIPT_ constants. When only one hidden item
         ' is loaded, index 0 still means all accounts.
         Select Case cboViewReceiptDocType.SelectedIndex
             Case VIEWRECEIPT_ALLACCOUNT
-                viewAllAccountType = ViewReceiptAccountType.AllAccount
+                receiptAccountType = ViewReceiptAccountType.AllAccount
             Case VIEWRECEIPT_ACCOUNTA
-                viewAllAccountType = ViewReceiptAccountType.AccountA
+                receiptAccountType = ViewReceiptAccountType.AccountA
             Case VIEWRECEIPT_ACCOUNTB
-                viewAllAccountType = ViewReceiptAccountType.AccountB
+                receiptAccountType = ViewReceiptAccountType.AccountB
         End Select
 
-        Dim viewStaff As POSTypeClass.Data_StaffDetail
+        Dim endDayStaff As POSTypeClass.Data_StaffDetail
 
         Dim saleStockOnlyViewType As DisplaySaleAndStockOnlyType
         ' The combo is emptied whenever it is hidden, so an empty list means the filter passed to
@@ -126,31 +125,31 @@ Friend Class frmDisplayAllSessionFenmeNix
         End If
 
 
-        Dim strCriteriaDate, strEndDate As String
+        Dim strEndDate, strStartDate As String
 
         'swap searching date if start date value greater than end date value
         If dtpStartSessionDate.Value.Date > dtpEndSessionDate.Value.Date Then
-            strEndDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpEndSessionDate.Value.Date)
-            strCriteriaDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpStartSessionDate.Value.Date)
-        Else
+            strStartDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpEndSessionDate.Value.Date)
             strEndDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpStartSessionDate.Value.Date)
-            strCriteriaDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpEndSessionDate.Value.Date)
+        Else
+            strStartDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpStartSessionDate.Value.Date)
+            strEndDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpEndSessionDate.Value.Date)
         End If
 
         ' Staff data for the report is taken from the later date of the range.
-        viewStaff = SessionModule.SetEndDayStaffData(clsVariable, strCriteriaDate)
+        endDayStaff = SessionModule.GetEndDayStaffData(clsVariable, strEndDate)
 
-        SessionModule.SetSessionDetailIntoDataTableAndCashInDrawer(clsVariable, 0, 0, strEndDate, strCriteriaDate, viewAllAccountType, SessionGlobal.DisplaySessionType.AllSessionInOneDay, saleStockOnlyViewType, "")
+        SessionModule.SetSessionDetailIntoDataTableAndCashInDrawer(clsVariable, 0, 0, strStartDate, strEndDate, receiptAccountType, SessionGlobal.DisplaySessionType.AllSessionInOneDay, saleStockOnlyViewType, "")
         ' Only the later date is passed on here, while the call above receives both ends of the
         ' range.
-        SessionModule.PrepareSessionListForThisSession(clsVariable, strCriteriaDate, _viewByStaff, viewStaff, viewAllAccountType, SessionGlobal.DisplaySessionType.AllSessionInOneDay, saleStockOnlyViewType, False)
+        SessionModule.PrepareSessionListForThisSession(clsVariable, strEndDate, _viewByStaff, endDayStaff, receiptAccountType, SessionGlobal.DisplaySessionType.AllSessionInOneDay, saleStockOnlyViewType, False)
         SessionModule.PrepareBankAccountInformationForThisSession(clsVariable, _viewByStaff)
-        SessionModule.DisplaySummarySessionFromSessionArrayListIntoListView(clsVariable, lblSessionHeader, lvwSaleInSession, viewStaff, viewAllAccountType, SessionGlobal.DisplaySessionType.AllSessionInOneDay, saleStockOnlyViewType, False)
+        SessionModule.DisplaySummarySessionFromSessionArrayListIntoListView(clsVariable, lblSessionHeader, lvwSaleInSession, endDayStaff, receiptAccountType, SessionGlobal.DisplaySessionType.AllSessionInOneDay, saleStockOnlyViewType, False)
 
         xcmdPrintSelectSession.Enabled = True
     End Sub
 
-    Private Sub frmDisplayCompleteSession_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDisplayAllSessionFenmeNix_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         dtpStartSessionDate.Format = DateTimePickerFormat.Custom
         dtpStartSessionDate.CustomFormat = FrontUtil.clsUtilData.StringFormat_Date
@@ -193,17 +192,17 @@ Friend Class frmDisplayAllSessionFenmeNix
                 xcmdSelectSession.Left = cboViewReceiptDocType.Left + cboViewReceiptDocType.Width + 8
         End Select
 
-        cboViewReceiptDocType.SelectedIndex = 0
+        cboViewReceiptDocType.SelectedIndex = VIEWRECEIPT_ALLACCOUNT
         ' The sale and non-sale choice is offered only for session form 8 with the
         ' DisplaySaleAndStockOnly type. Its items must stay in the order of the
         ' VIEWSALESTOCKONLYTYPE_ constants.
-        If _sessionForm = 8 And _saleStockOnlyViewType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly Then
+        If _sessionForm = SessionGlobal.SESSIONFORM_FENMENIX And _saleStockOnlyViewType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly Then
             cboSaleStockOnlyViewType.Visible = True
             cboSaleStockOnlyViewType.Items.Clear()
             cboSaleStockOnlyViewType.Items.Add(GetLanguageText(28, 19, "Sale and Non Sale"))
             cboSaleStockOnlyViewType.Items.Add(GetLanguageText(28, 20, "Sale Only"))
             cboSaleStockOnlyViewType.Items.Add(GetLanguageText(28, 21, "Non Sale Only"))
-            cboSaleStockOnlyViewType.SelectedIndex = 0
+            cboSaleStockOnlyViewType.SelectedIndex = VIEWSALESTOCKONLYTYPE_COMBINE
         Else
             cboSaleStockOnlyViewType.Items.Clear()
             cboSaleStockOnlyViewType.Visible = False

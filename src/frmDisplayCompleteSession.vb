@@ -94,26 +94,26 @@ Friend Class frmDisplayCompleteSession
         Dim Count As Integer
         Dim lvi As ListViewItem
         Dim sLine As String
-        Dim tempDate As Date
+        Dim laterSearchDate As Date
         Dim bCheckBeforeEndDayTime As Boolean
 
 
-        ' An end date earlier than the start date is swapped rather than rejected. tempDate always
+        ' An end date earlier than the start date is swapped rather than rejected. laterSearchDate always
         ' holds the later of the two days, e.g. 5 to 3 searches 3 to 5 and checks 5.
         If dtpEndDate.Value.Date < dtpStartDate.Value.Date Then
             sEndDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpStartDate.Value.Date)
             sStartDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpEndDate.Value.Date)
-            tempDate = dtpStartDate.Value.Date
+            laterSearchDate = dtpStartDate.Value.Date
         Else
             sEndDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpEndDate.Value.Date)
             sStartDate = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtpStartDate.Value.Date)
-            tempDate = dtpEndDate.Value.Date
+            laterSearchDate = dtpEndDate.Value.Date
         End If
 
         ' Unless current-date viewing is allowed, a range whose later day is on or after the
         ' current session date is refused before any query runs.
         If clsVariable.SessionReportCanViewCurrentDate = False Then
-            If clsVariable.SessionCurrentDate <= tempDate Then
+            If clsVariable.SessionCurrentDate <= laterSearchDate Then
                 POSAuthorizeAndMessageModule.POSFrontAuthorizeAndMessage.MessageDialog(POSLanguageFunction.GetLanguageText(29, 13, "ไม่อนุญาตให้เลือกดูรายงานของวันที่มากกว่าหรือเท่ากับวันที่ขายปัจจุบันได้"), POSLanguageFunction.GetLanguageText(29, 14, "Invalid Data"), MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -122,7 +122,7 @@ Friend Class frmDisplayCompleteSession
         ' sessionForm is only set in InitViewReceiptDocType, which runs from Load, so searching
         ' depends on Load having run first. Form 8 always skips the before-end-of-day check. Other
         ' forms skip it only when each terminal has its own database.
-        If sessionForm = 8 Then
+        If sessionForm = SessionGlobal.SESSIONFORM_FENMENIX Then
             bCheckBeforeEndDayTime = False
         Else
             bCheckBeforeEndDayTime = Not clsUtilData.POSUseDatabaseForEachTerminal
@@ -233,20 +233,20 @@ Friend Class frmDisplayCompleteSession
                 viewCloseAccount = ViewReceiptAccountType.AccountB
         End Select
 
-        Dim viewSaleOnlyType As DisplaySaleAndStockOnlyType
+        Dim saleStockOnlyViewType As DisplaySaleAndStockOnlyType
 
         ' The list is empty unless sessionForm is 8. That case uses DisplaySaleAndStockOnly, a
         ' value separate from the Combine choice picked by Case Else.
         If cboSaleStockOnlyViewType.Items.Count = 0 Then
-            viewSaleOnlyType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly
+            saleStockOnlyViewType = DisplaySaleAndStockOnlyType.DisplaySaleAndStockOnly
         Else
             Select Case cboSaleStockOnlyViewType.SelectedIndex
                 Case VIEWSALESTOCKONLYTYPE_ONLYSALE
-                    viewSaleOnlyType = DisplaySaleAndStockOnlyType.OnlySaleTransaction
+                    saleStockOnlyViewType = DisplaySaleAndStockOnlyType.OnlySaleTransaction
                 Case VIEWSALESTOCKONLYTYPE_ONLYSTOCKONLY
-                    viewSaleOnlyType = DisplaySaleAndStockOnlyType.OnlyStockOnlyTransaction
+                    saleStockOnlyViewType = DisplaySaleAndStockOnlyType.OnlyStockOnlyTransaction
                 Case Else
-                    viewSaleOnlyType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
+                    saleStockOnlyViewType = DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
             End Select
         End If
 
@@ -267,13 +267,13 @@ Friend Class frmDisplayCompleteSession
         Dim sSessionDate As String = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(POSSessionSQL.GetSessionDateForThisSession(clsVariable.POSDBUtil, clsVariable.POSConn, selSessionID, selComID))
 
         'ขอดูแบบละเอียด
-        SetSessionDetailIntoDataTableAndCashInDrawer(clsVariable, selSessionID, selComID, "", "", viewCloseAccount, SessionGlobal.DisplaySessionType.CompleteSession, viewSaleOnlyType, "")
+        SetSessionDetailIntoDataTableAndCashInDrawer(clsVariable, selSessionID, selComID, "", "", viewCloseAccount, SessionGlobal.DisplaySessionType.CompleteSession, saleStockOnlyViewType, "")
 
-        PrepareSessionListForThisSession(clsVariable, sSessionDate, _viewByStaff, viewCloseStaff, viewCloseAccount, SessionGlobal.DisplaySessionType.CompleteSession, viewSaleOnlyType, False)
+        PrepareSessionListForThisSession(clsVariable, sSessionDate, _viewByStaff, viewCloseStaff, viewCloseAccount, SessionGlobal.DisplaySessionType.CompleteSession, saleStockOnlyViewType, False)
 
         PrepareBankAccountInformationForThisSession(clsVariable, _viewByStaff)
 
-        DisplaySummarySessionFromSessionArrayListIntoListView(clsVariable, lblSessionHeader, lvwSaleInSession, viewCloseStaff, viewCloseAccount, SessionGlobal.DisplaySessionType.CompleteSession, viewSaleOnlyType, False)
+        DisplaySummarySessionFromSessionArrayListIntoListView(clsVariable, lblSessionHeader, lvwSaleInSession, viewCloseStaff, viewCloseAccount, SessionGlobal.DisplaySessionType.CompleteSession, saleStockOnlyViewType, False)
 
         ' Printing is enabled only after a session summary has been built here.
         xcmdPrintSelectSession.Enabled = True
@@ -327,14 +327,14 @@ Friend Class frmDisplayCompleteSession
 
         End Select
         ' Every branch adds at least one item, so index 0 is always valid.
-        cboViewReceiptDocType.SelectedIndex = 0
+        cboViewReceiptDocType.SelectedIndex = VIEWRECEIPT_ALLACCOUNT
 
 
         ' The form type is taken from the all-sessions-in-one-day display, and this type is also
         ' used for the search check.
         sessionForm = SessionFormForDisplay(clsVariable, SessionGlobal.DisplaySessionType.AllSessionInOneDay)
 
-        If sessionForm = 8 Then
+        If sessionForm = SessionGlobal.SESSIONFORM_FENMENIX Then
             cboSaleStockOnlyViewType.Visible = True
             cboSaleStockOnlyViewType.Items.Clear()
             cboSaleStockOnlyViewType.Items.Add(POSLanguageFunction.GetLanguageText(28, 19, "Sale and Non Sale"))

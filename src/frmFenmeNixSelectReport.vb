@@ -24,8 +24,7 @@ Friend Class frmFenmeNixSelectReport
         clsVariable = clsGlobal
 
         ' ปรับขนาดฟอร์มตามความละเอียดจอภาพ
-        Dim formSize As New Size(FORM_WIDTH, FORM_HEIGHT)
-        Me.Size = AdjustForm.AdjustSizeByScreenResolution(formSize)
+        Me.Size = AdjustForm.AdjustSizeByScreenResolution(New Size(FORM_WIDTH, FORM_HEIGHT))
         AdjustForm.AdjustControlByScreenResolution(Me)
         _searchComputerID = searchComputerID
         _viewByStaff = viewByStaff

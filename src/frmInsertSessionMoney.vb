@@ -44,7 +44,6 @@ Friend Class frmInsertSessionMoney
         ' depend on it.
         SetControlPropertyInForm()
 
-        Dim newFormSize As New Size(FORM_WIDTH_WITHTOUCHSCREEN, FORM_HEIGHT_WITHTOUCHSCREEN)
         xcmdOk.Visible = False
         pnlNumberKeyPad.Visible = True
         ' Opening a shift cannot be cancelled, so Cancel is shown only when closing.
@@ -53,7 +52,7 @@ Friend Class frmInsertSessionMoney
         Else
             xcmdCancel.Visible = True
         End If
-        Me.Size = clsAdjustFormAndControl.AdjustForm.AdjustSizeByScreenResolution(newFormSize)
+        Me.Size = clsAdjustFormAndControl.AdjustForm.AdjustSizeByScreenResolution(New Size(FORM_WIDTH_WITHTOUCHSCREEN, FORM_HEIGHT_WITHTOUCHSCREEN))
 
         clsAdjustFormAndControl.AdjustForm.AdjustControlByScreenResolution(Me)
         clsAdjustFormAndControl.AdjustForm.AdjustControlByScreenResolution(pnlNumberKeyPad)

@@ -101,7 +101,7 @@ Friend Class frmNoCopy
     ''' Cancels every other close, such as the title-bar X or Alt+F4; the dialog ends only through
     ''' OK.
     ''' </summary>
-    Private Sub frmInsertSessionMoney_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub frmNoCopy_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If clickCloseForm = False Then
             e.Cancel = True
             Exit Sub
