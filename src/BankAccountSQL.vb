@@ -5,7 +5,7 @@ Public Class BankAccountSQL
     Public Shared Function GetTotalPaymentFromReceipt(ByVal dbUtil As POSMySQL.POSControl.CDBUtil, ByVal objCnn As MySql.Data.MySqlClient.MySqlConnection, _
                                                         ByVal sessionID As Integer, ByVal sessionComputerID As Integer, ByVal transStatus As String, _
                                                         ByVal paymentType As String) As Decimal
-        Dim dtSession As DataTable
+        Dim dtPayAmount As DataTable
         Dim strSQL As String
         Dim strPayType As String
         If paymentType <> "" Then
@@ -17,9 +17,9 @@ Public Class BankAccountSQL
                     "Where ot.TransactionID = pd.TransactionID AND ot.ComputerID = pd.ComputerID AND " & _
                     " ot.TransactionStatusID IN (" & transStatus & ") AND " & _
                     " ot.SessionID = " & sessionID & " AND ot.CloseComputerID = " & sessionComputerID & strPayType
-        dtSession = dbUtil.List(strSQL, objCnn)
-        If Not IsDBNull(dtSession.Rows(0)("TotalPayAmount")) Then
-            Return dtSession.Rows(0)("TotalPayAmount")
+        dtPayAmount = dbUtil.List(strSQL, objCnn)
+        If Not IsDBNull(dtPayAmount.Rows(0)("TotalPayAmount")) Then
+            Return dtPayAmount.Rows(0)("TotalPayAmount")
         End If
         Return 0
     End Function
@@ -28,25 +28,25 @@ Public Class BankAccountSQL
                                                         ByVal objCnn As MySql.Data.MySqlClient.MySqlConnection, _
                                                         ByVal sessionID As Integer, ByVal sessionComputerID As Integer, _
                                                         ByRef totalCashIn As Decimal, ByRef totalCashOut As Decimal) As Integer
-        Dim dtSession As DataTable
+        Dim dtCashInOut As DataTable
         Dim strSQL As String
         Dim iCount As Integer
         strSQL = "Select CashMovement, Sum(TotalCashOutPrice * CashMovement) as TotalPrice " & _
                       "From CashOutOrderTransaction  Where SessionID = " & sessionID & "" & _
                       " AND ComputerID = " & sessionComputerID & " AND  " & _
                       "TransactionStatusID = " & 2 & " Group By CashMovement "
-        dtSession = dbUtil.List(strSQL, objCnn)
+        dtCashInOut = dbUtil.List(strSQL, objCnn)
 
         totalCashIn = 0
         totalCashOut = 0
-        For iCount = 0 To dtSession.Rows.Count - 1
-            If IsDBNull(dtSession.Rows(iCount)("TotalPrice")) Then
-                dtSession.Rows(iCount)("TotalPrice") = 0
+        For iCount = 0 To dtCashInOut.Rows.Count - 1
+            If IsDBNull(dtCashInOut.Rows(iCount)("TotalPrice")) Then
+                dtCashInOut.Rows(iCount)("TotalPrice") = 0
             End If
-            If dtSession.Rows(iCount)("CashMovement") = 1 Then
-                totalCashIn = dtSession.Rows(iCount)("TotalPrice")
+            If dtCashInOut.Rows(iCount)("CashMovement") = 1 Then
+                totalCashIn = dtCashInOut.Rows(iCount)("TotalPrice")
             Else
-                totalCashOut = dtSession.Rows(iCount)("TotalPrice")
+                totalCashOut = dtCashInOut.Rows(iCount)("TotalPrice")
             End If
         Next
     End Function
@@ -54,14 +54,14 @@ Public Class BankAccountSQL
     Public Shared Function GetTotalAdjustAmount(ByVal dbUtil As POSMySQL.POSControl.CDBUtil, _
                                                         ByVal objCnn As MySql.Data.MySqlClient.MySqlConnection, _
                                                         ByVal sessionID As Integer, ByVal sessionComputerID As Integer) As Decimal
-        Dim dtSession As DataTable
+        Dim dtAdjustAmount As DataTable
         Dim strSQL As String
         strSQL = " Select Sum(AdjustAmount) as TotalAdjustAmount From SessionAdjustAmountInAccount " & _
                         "Where SessionID = " & sessionID & " AND ComputerID = " & sessionComputerID
-        dtSession = dbUtil.List(strSQL, objCnn)
+        dtAdjustAmount = dbUtil.List(strSQL, objCnn)
 
-        If Not IsDBNull(dtSession.Rows(0)("TotalAdjustAmount")) Then
-            Return dtSession.Rows(0)("TotalAdjustAmount")
+        If Not IsDBNull(dtAdjustAmount.Rows(0)("TotalAdjustAmount")) Then
+            Return dtAdjustAmount.Rows(0)("TotalAdjustAmount")
         End If
         Return 0
     End Function
@@ -69,14 +69,14 @@ Public Class BankAccountSQL
     Public Shared Function GetNewAccountID(ByVal dbUtil As POSMySQL.POSControl.CDBUtil, _
                                         ByVal objCnn As MySql.Data.MySqlClient.MySqlConnection, _
                                         ByVal objTrans As MySql.Data.MySqlClient.MySqlTransaction, ByVal shopID As Integer) As Integer
-        Dim dtSession As DataTable
+        Dim dtMaxAccountID As DataTable
         Dim strSQL As String
         strSQL = "Select Max(AccountID) + 1 as MaxAccountID From SessionBankAccountDetail Where AccountShopID = " & shopID
-        dtSession = dbUtil.List(strSQL, objCnn, objTrans)
-        If dtSession.Rows.Count = 0 Then Return 1
+        dtMaxAccountID = dbUtil.List(strSQL, objCnn, objTrans)
+        If dtMaxAccountID.Rows.Count = 0 Then Return 1
 
-        If Not IsDBNull(dtSession.Rows(0)("MaxAccountID")) Then
-            Return dtSession.Rows(0)("MaxAccountID")
+        If Not IsDBNull(dtMaxAccountID.Rows(0)("MaxAccountID")) Then
+            Return dtMaxAccountID.Rows(0)("MaxAccountID")
         End If
         Return 1
     End Function

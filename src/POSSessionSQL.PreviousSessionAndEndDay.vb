@@ -333,8 +333,7 @@ Partial Friend Class POSSessionSQL
         ' yet.
         Dim sql As String = "Select * From SessionEndDayDetail Where SessionDate = " & _
                 FormatDateForMySQL(sessionDate) & " AND ProductLevelID = " & productLevelID
-        Dim dt As DataTable = dbUtil.List(sql, objCnn)
-        Return dt
+        Return dbUtil.List(sql, objCnn)
     End Function
 
     ''' <summary>

@@ -22,10 +22,10 @@ Partial Class POSSessionSQL
         ' 2 puts every row under SaleMode 0. 1 returns the column as DocType, not SaleMode, so
         ' callers must read a different column name.
         Select Case groupBySaleMode
-            Case 2
+            Case GROUPSUMMARYSESSION_FORALLSALEMODE
                 saleModeSt = " 0 as SaleMode, "
                 groupBySt = " "
-            Case 1
+            Case GROUPSUMMARYSESSION_FOROTHERRECEIPT
                 saleModeSt = " sd.DocType, "
                 groupBySt = " sd.DocType, "
             Case Else
@@ -105,15 +105,15 @@ Partial Class POSSessionSQL
         ' 3 puts every row under SaleMode 0. Any value other than 1, 2 or 3 gives one total row
         ' with no sale-mode column.
         Select Case saleSummaryType
-            Case 2
+            Case SALESUMMARYSESSION_BYRECEIPT
                 groupBySaleModeStInSelect = " sd.DocType, "
                 groupBySt = " sd.DocType "
                 orderBySaleModeSt = " DocType "
-            Case 1
+            Case SALESUMMARYSESSION_BYSALEMODE
                 groupBySaleModeStInSelect = " sd.SaleMode, "
                 groupBySt = " sd.SaleMode "
                 orderBySaleModeSt = " SaleMode "
-            Case 3
+            Case SALESUMMARYSESSION_BYALLSALEMODE
                 groupBySaleModeStInSelect = " 0 as SaleMode, "
                 groupBySt = ""
                 orderBySaleModeSt = " SaleMode "
@@ -242,7 +242,7 @@ Partial Class POSSessionSQL
         Dim closeSession As String
         Dim dtbHistoryAll As DataTable
         Dim strDeleteOrderHistoryFunctionSt As String
-        Dim firstPartResult As String
+        Dim productGroupNotInFilter As String
 
         '*************************************************
         '* 1 (Add New Menu), 7 (Add Minus Item), 27 (Normal Delete Order),
@@ -339,11 +339,11 @@ Partial Class POSSessionSQL
         End If
 
         If productGroupIDNotIn <> "" Then
-            firstPartResult = " AND hp.ProductID NOT IN (Select p.ProductID From Products p, ProductDept pd " & _
+            productGroupNotInFilter = " AND hp.ProductID NOT IN (Select p.ProductID From Products p, ProductDept pd " & _
             " Where p.ProductDeptID = pd.ProductDeptID AND pd.ProductGroupID IN " & _
             "(" & productGroupIDNotIn & ")) "
         Else
-            firstPartResult = ""
+            productGroupNotInFilter = ""
         End If
 
         If Not isGroupByEachType Then
@@ -351,7 +351,7 @@ Partial Class POSSessionSQL
             ' 12.35 * 3 = 37.05.
             sqlSt = "Select Sum(Round(ProductPrice, " & noDecimalDigitForCalculatePrice & ") * ChangeAmount) as CancelPrice, Sum(ChangeAmount) as CancelAmount " & _
             "From OrderTransaction ot INNER JOIN HistoryOfChangeDetailSubmitOrder hp ON hp.TransactionID = ot.TransactionID AND " & _
-            " hp.ComputerID = ot.ComputerID " & firstPartResult & _
+            " hp.ComputerID = ot.ComputerID " & productGroupNotInFilter & _
             "Where hp.ChangeDateTime >= " & openSession & " AND hp.ChangeDateTime <= " & closeSession & " AND " & _
             " hp.FrontFunctionID IN (" & strDeleteOrderHistoryFunctionSt & ") AND " & _
             " ot.TransactionStatusID IN (" & statusSt & ") " & _
@@ -361,7 +361,7 @@ Partial Class POSSessionSQL
             ' Same totals as above, with one row per front function, sorted by its description.
             sqlSt = "Select f.FrontFunctionID, f.Description, Sum(Round(ProductPrice, " & noDecimalDigitForCalculatePrice & ") * ChangeAmount) as CancelPrice, Sum(ChangeAmount) as CancelAmount " & _
             "From OrderTransaction ot INNER JOIN HistoryOfChangeDetailSubmitOrder hp ON hp.TransactionID = ot.TransactionID AND hp.ComputerID = ot.ComputerID " & _
-            " INNER JOIN FrontFunctionDescription f ON hp.FrontFunctionID = f.FrontFunctionID " & firstPartResult & _
+            " INNER JOIN FrontFunctionDescription f ON hp.FrontFunctionID = f.FrontFunctionID " & productGroupNotInFilter & _
             "Where hp.ChangeDateTime >= " & openSession & " AND hp.ChangeDateTime <= " & closeSession & " AND " & _
             " hp.FrontFunctionID IN (" & strDeleteOrderHistoryFunctionSt & ") AND " & _
             " ot.TransactionStatusID IN (" & statusSt & ") " & _

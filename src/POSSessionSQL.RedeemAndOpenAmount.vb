@@ -186,14 +186,14 @@ Partial Class POSSessionSQL
     ''' </summary>
     Public Shared Function CheckAndCreateSessionEditOpenAmount(ByVal dbUtil As CDBUtil, ByVal objcnn As MySqlConnection) As Integer
         Dim sqlStatement As String = "Select * From SessionEditOpenAmount Where EditID = 1 "
-        Dim b As Boolean = True
+        Dim isTableExist As Boolean = True
         Dim dt As DataTable
         Try
             dt = dbUtil.List(sqlStatement, objcnn)
         Catch ex As Exception
-            b = False
+            isTableExist = False
         End Try
-        If b = False Then
+        If isTableExist = False Then
             ' EditID is the auto-increment column and comes first in the composite primary key, as
             ' InnoDB requires.
             sqlStatement = "CREATE TABLE SessionEditOpenAmount (EditID int NOT NULL Auto_Increment, SessionID int NOT NULL DEFAULT '0', ComputerID int NOT NULL DEFAULT '0', " & _

@@ -15,7 +15,7 @@ Partial Class POSSessionSQL
         If orderStatus <> "" Then
             tmpStr = tmpStr & " AND sp.OrderStatusID IN (" & orderStatus & ") "
         End If
-        Dim sumDt As DataTable
+        Dim dtPriceGroup As DataTable
         Dim i As Integer
         If listAllPromotion Then
 
@@ -25,9 +25,9 @@ Partial Class POSSessionSQL
             ' promotion IDs that appear in both halves. sessionDate is pasted in as is, so it must
             ' already be a valid SQL date literal.
             sqlStr = "Select pp.PriceGroupID From PromotionPriceGroup pp, PromotionShopLink ps Where pp.PriceGroupID = ps.PriceGroupID AND ps.ShopID = " & shopID & " AND pp.Deleted = 0 AND  pp.Activated = 1 AND pp.PriceFromDate <= " & sessionDate & " AND  (pp.PriceToDate >= " & sessionDate & " OR pp.PriceToDate IS NULL)  UNION Select Distinct PriceGroupID From SessionPromotionTemp" & sessionComID & " Where PriceGroupID <> 0 "
-            sumDt = dbUtil.List(sqlStr, objCnn)
-            For i = 0 To sumDt.Rows.Count - 1
-                strPriceGroupID = strPriceGroupID & sumDt.Rows(i).Item("PriceGroupID") & ", "
+            dtPriceGroup = dbUtil.List(sqlStr, objCnn)
+            For i = 0 To dtPriceGroup.Rows.Count - 1
+                strPriceGroupID = strPriceGroupID & dtPriceGroup.Rows(i).Item("PriceGroupID") & ", "
             Next i
             If strPriceGroupID <> "" Then
                 ' Strips the trailing ", " from the list, e.g. "3, 7, " becomes "3, 7".
@@ -76,17 +76,17 @@ Partial Class POSSessionSQL
         ' value omits the shop columns, but rows stay split per shop because the GROUP BY keeps
         ' them.
         Select Case saleSummaryType
-            Case 2
+            Case SALESUMMARYSESSION_BYRECEIPT
                 'Group By DocType
                 selectXSql = " sd.DocType, pl.ProductLevelCode as ShopCode, pl.ProductLevelName as ShopName, pl.ProductLevelID as ShopID, "
                 groupBySql = "sd.DocType, "
                 orderBySql = "ShopCode, ShopName, sd.DocType, "
-            Case 1
+            Case SALESUMMARYSESSION_BYSALEMODE
 
                 selectXSql = " sd.SaleMode, pl.ProductLevelCode as ShopCode, pl.ProductLevelName as ShopName, pl.ProductLevelID as ShopID, "
                 groupBySql = "sd.SaleMode, "
                 orderBySql = "ShopCode, ShopName, sd.SaleMode, "
-            Case 3
+            Case SALESUMMARYSESSION_BYALLSALEMODE
                 'No Group bu saleMode, docType
                 selectXSql = " 0 as SaleMode, pl.ProductLevelCode as ShopCode, pl.ProductLevelName as ShopName, pl.ProductLevelID as ShopID, "
                 ' Blank rather than empty, so "Group by " runs straight into the shop columns that
@@ -126,20 +126,20 @@ Partial Class POSSessionSQL
         End If
 
         Dim i As Integer
-        Dim tmpArrInput() As String
-        Dim tmpStr1 As String
+        Dim productGroupCodes() As String
+        Dim productGroupCodeList As String
         If productGroupCodeDisplayBySaleMode <> "" Then
             ' Each code is quoted and escaped, e.g. "A,B" becomes "'A', 'B'".
-            tmpArrInput = Split(productGroupCodeDisplayBySaleMode, ",")
-            tmpStr1 = ""
-            For i = 0 To tmpArrInput.Length - 1
-                tmpStr1 = tmpStr1 & "'" & ReplaceSuitableStringForSQL(tmpArrInput(i)) & "', "
+            productGroupCodes = Split(productGroupCodeDisplayBySaleMode, ",")
+            productGroupCodeList = ""
+            For i = 0 To productGroupCodes.Length - 1
+                productGroupCodeList = productGroupCodeList & "'" & ReplaceSuitableStringForSQL(productGroupCodes(i)) & "', "
             Next i
-            tmpStr1 = Mid(tmpStr1, 1, Len(tmpStr1) - 2)
+            productGroupCodeList = Mid(productGroupCodeList, 1, Len(productGroupCodeList) - 2)
         Else
             ' An empty quoted string keeps both IN lists valid. With no codes, the first half only
             ' matches groups whose code is empty, and the second half takes all others.
-            tmpStr1 = "''"
+            productGroupCodeList = "''"
         End If
 
         ' Groups listed in productGroupCodeDisplayBySaleMode get one row per SaleMode. All other
@@ -149,14 +149,14 @@ Partial Class POSSessionSQL
         " Sum(sd.Amount) as TotalAmount, Sum(sd.TotalPrice) as TotalSalePrice, pg.ProductGroupOrdering From SessionOrderDetailTemp" & sessionComID & _
         " sd, Products p, ProductDept pd, ProductGroup pg, " & _
         "   ProductLevel pl Where sd.ProductID = p.ProductID And p.ProductDeptID = pd.ProductDeptID AND pd.ProductGroupID = pg.ProductGroupID AND  " & _
-        "  sd.ShopID = pl.ProductLevelID " & tmpStr & " AND pg.ProductGroupCode IN (" & tmpStr1 & ") " & _
+        "  sd.ShopID = pl.ProductLevelID " & tmpStr & " AND pg.ProductGroupCode IN (" & productGroupCodeList & ") " & _
         " Group by sd.SaleMode, pl.ProductLevelCode, pl.ProductLevelName, pg.ProductGroupName, pl.ProductLevelID, pg.ProductGroupID, " & _
         "  pg.ProductGroupOrdering " & _
         " UNION ALL Select 0 as SaleMode, " & groupNameSql & " as GroupName, pg.ProductGroupID as GroupID, " & _
         " Sum(sd.Amount) as TotalAmount, Sum(sd.TotalPrice) as TotalSalePrice, pg.ProductGroupOrdering From SessionOrderDetailTemp" & sessionComID & _
         " sd, Products p, ProductDept pd, ProductGroup pg, " & _
         "   ProductLevel pl Where sd.ProductID = p.ProductID And p.ProductDeptID = pd.ProductDeptID AND pd.ProductGroupID = pg.ProductGroupID AND  " & _
-        "  sd.ShopID = pl.ProductLevelID " & tmpStr & " AND pg.ProductGroupCode NOT IN (" & tmpStr1 & ") " & _
+        "  sd.ShopID = pl.ProductLevelID " & tmpStr & " AND pg.ProductGroupCode NOT IN (" & productGroupCodeList & ") " & _
         " Group by pl.ProductLevelCode, pl.ProductLevelName, pg.ProductGroupName, pl.ProductLevelID, pg.ProductGroupID, " & _
          "  pg.ProductGroupOrdering " & _
          " Order by ProductGroupOrdering, SaleMode, GroupName, GroupID "
@@ -184,10 +184,10 @@ Partial Class POSSessionSQL
         ' The codes differ from GetSaleSummaryInSession: here 2 means no split (SaleMode 0), 1
         ' splits by DocType, and anything else splits by SaleMode.
         Select Case groupBySaleMode
-            Case 2
+            Case GROUPSUMMARYSESSION_FORALLSALEMODE
                 strSelectXSql = " 0 as SaleMode, "
                 groupBySql = " "
-            Case 1
+            Case GROUPSUMMARYSESSION_FOROTHERRECEIPT
                 strSelectXSql = " sd.DocType, "
                 groupBySql = " sd.DocType, "
             Case Else
@@ -214,7 +214,7 @@ Partial Class POSSessionSQL
     Public Shared Function GetCashInOutOrderDetailInSession(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal sessionComID As Integer, ByVal isGroupByProduct As Boolean, ByVal displayAllCashInOut As Boolean, ByVal notIncludeCashoutType As String, ByVal isGroupByComputer As Boolean, ByVal noDecimalDigitForCalculatePrice As Integer) As DataTable
         Dim sqlStr As String
         ' Only cash-in/out transactions with TransactionStatusID 2 are read.
-        Dim inCommingOrderStatus As String = " (2) "
+        Dim paidTransStatus As String = " (2) "
         Dim confirmedTransStatus As String = " (1,5) "
         Dim tmpStr As String
         If notIncludeCashoutType <> "" Then
@@ -241,7 +241,7 @@ Partial Class POSSessionSQL
                 " ot.CashMovement, ot.ComputerID as SessionComputerID, ot.CashOutDateTime " & strExtraSelect & _
                 " From SessionDetailTemp" & sessionComID & " s, CashOutOrderTransaction ot, CashOutOrderDetail od " & _
                 " Where ot.ComputerID = s.ComputerID AND ot.SessionID = s.SessionID AND " & _
-                " ot.TransactionStatusID IN " & inCommingOrderStatus & _
+                " ot.TransactionStatusID IN " & paidTransStatus & _
                 " AND ot.TransactionID = od.TransactionID AND " & _
                 " ot.ComputerID = od.ComputerID " & tmpStr & "Order by ot.CashMovement, od.ProductName, ot.CashOutDateTime "
 
@@ -264,7 +264,7 @@ Partial Class POSSessionSQL
                     " ot.CashMovement, od.ProductID, ot.CashOutDateTime " & strExtraSelect & _
                     " From SessionDetailTemp" & sessionComID & " s, CashOutOrderTransaction ot, CashOutOrderDetail od " & _
                     " Where ot.ComputerID = s.ComputerID AND ot.SessionID = s.SessionID AND " & _
-                    " ot.TransactionStatusID IN " & inCommingOrderStatus & _
+                    " ot.TransactionStatusID IN " & paidTransStatus & _
                     " AND ot.TransactionID = od.TransactionID AND " & _
                     " ot.ComputerID = od.ComputerID " & tmpStr & ") ot ON c.ProductID = ot.ProductID Where (c.Deleted = 0) OR (c.Deleted = 1 and NOT ot.transactionid IS NULL) Order by c.CashOutType, c.ProductName, c.ProductOrdering, ot.CashOutDateTime "
 
@@ -293,7 +293,7 @@ Partial Class POSSessionSQL
             " Count(*) as CashOutAmount " & strExtraSelect & SelectComputer & _
             " From SessionDetailTemp" & sessionComID & " s, CashOutOrderTransaction ot, CashOutOrderDetail od " & _
             " Where ot.ComputerID = s.ComputerID AND ot.SessionID = s.SessionID AND " & _
-            " ot.TransactionStatusID IN " & inCommingOrderStatus & _
+            " ot.TransactionStatusID IN " & paidTransStatus & _
             " AND ot.TransactionID = od.TransactionID AND " & _
             " ot.ComputerID = od.ComputerID " & tmpStr & "Group By ot.CashMovement, od.ProductName, od.OrderStatusID, ot.TransactionStatusID, od.CashOutType " & groupByComputer & "Order by ot.CashMovement, od.ProductName"
 
@@ -306,8 +306,8 @@ Partial Class POSSessionSQL
 
     Public Shared Function GetPreviousCashInOutSummary(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal currentSessionID As Integer, ByVal sessionComID As Integer, ByVal sessionShopID As Integer, ByVal sessionDate As String, ByVal noDecimalDigitForCalculatePrice As Integer) As DataTable
         Dim sqlStr As String
-        Dim inCommingOrderStatus As String = " (2) "
-        Dim outCommingOrderStatus As String = " (1,5) "
+        Dim paidTransStatus As String = " (2) "
+        Dim validOrderStatus As String = " (1,5) "
         ' The table name carries the computer ID so terminals do not share it. Dropping first
         ' clears rows left over if an earlier call failed before its own drop.
         sqlStr = "Drop Table If Exists PreviousSessionForCashInOut" & sessionComID & "; "
@@ -329,7 +329,7 @@ Partial Class POSSessionSQL
         " Sum(Round(TotalCashOutPrice, " & noDecimalDigitForCalculatePrice & ") * ot.CashMovement) as TotalCashInOut " & _
         " From PreviousSessionForCashInOut" & sessionComID & " s, CashOutOrderTransaction ot, CashOutOrderDetail od " & _
         " Where ot.ComputerID = s.SessionComputerID AND ot.SessionID = s.SessionID AND ot.TransactionID = od.TransactionID AND " & _
-        " ot.ComputerID = od.ComputerID AND od.OrderStatusID IN " & outCommingOrderStatus & " AND ot.TransactionStatusID IN " & inCommingOrderStatus & _
+        " ot.ComputerID = od.ComputerID AND od.OrderStatusID IN " & validOrderStatus & " AND ot.TransactionStatusID IN " & paidTransStatus & _
         "Group by ot.SessionID, ot.ComputerID, od.CashOutType "
 
         Dim resultDt As DataTable = dbUtil.List(sqlStr, objCnn)
@@ -356,10 +356,10 @@ Partial Class POSSessionSQL
         Dim strSelectXSql As String
         Dim groupBySql As String
         Select Case groupBySaleMode
-            Case 2
+            Case GROUPSUMMARYSESSION_FORALLSALEMODE
                 strSelectXSql = " 0 as SaleMode, "
                 groupBySql = " "
-            Case 1
+            Case GROUPSUMMARYSESSION_FOROTHERRECEIPT
                 strSelectXSql = " sd.DocType, "
                 groupBySql = " sd.DocType, "
             Case Else
@@ -399,10 +399,10 @@ Partial Class POSSessionSQL
         Dim strSelectXSql As String
         Dim groupBySql As String
         Select Case groupBySaleMode
-            Case 2
+            Case GROUPSUMMARYSESSION_FORALLSALEMODE
                 strSelectXSql = " 0 as SaleMode, "
                 groupBySql = " "
-            Case 1
+            Case GROUPSUMMARYSESSION_FOROTHERRECEIPT
                 strSelectXSql = " sd.DocType, "
                 groupBySql = " sd.DocType, "
             Case Else

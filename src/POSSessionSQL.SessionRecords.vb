@@ -63,7 +63,7 @@ Partial Class POSSessionSQL
         Return dbUtil.sqlExecute(updateSQL, objCnn)
     End Function
 
-    Public Shared Function CloseCurrentSession(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal SessionID As Integer, ByVal comID As Integer, ByVal cStaffID As Integer, ByVal closeTime As Date, ByVal isEndDaySession As Integer, ByVal shortOver As Decimal) As Integer
+    Public Shared Function CloseCurrentSession(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal SessionID As Integer, ByVal comID As Integer, ByVal closeStaffID As Integer, ByVal closeTime As Date, ByVal isEndDaySession As Integer, ByVal shortOver As Decimal) As Integer
         Dim formatDateTimeString = FormatDateTimeForMySQL(closeTime)
 
 
@@ -76,7 +76,7 @@ Partial Class POSSessionSQL
             addSQL = " "
         End If
 
-        Dim updateSQL As String = "Update Session Set CloseStaffID = " & cStaffID & _
+        Dim updateSQL As String = "Update Session Set CloseStaffID = " & closeStaffID & _
                                     ", IsEndDaySession = " & isEndDaySession & _
                                     ", CloseSessionDateTime = " & formatDateTimeString & _
                                     ", SessionUpdateDate = " & formatDateTimeString & addSQL & _
@@ -110,9 +110,9 @@ Partial Class POSSessionSQL
 
     Public Shared Function GetNewSessionID(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal comID As Integer, ByVal productLevelID As Integer, ByVal openStaffID As Integer, ByVal sessionDate As Date, ByVal openSessionDateTime As Date, ByVal startSessionMoney As Decimal) As Integer
         Dim newSessionID As Integer
-        Dim selectSQL As String
-        selectSQL = "Select Max(SessionID) + 1 as NewID , Count(SessionID) as SessionCount From Session Where ComputerID = " & comID
-        Dim dt As DataTable = dbUtil.List(selectSQL, objCnn)
+        Dim sql As String
+        sql = "Select Max(SessionID) + 1 as NewID , Count(SessionID) as SessionCount From Session Where ComputerID = " & comID
+        Dim dt As DataTable = dbUtil.List(sql, objCnn)
         If dt.Rows(0)("SessionCount") = 0 Then
             newSessionID = 1
         Else
@@ -121,13 +121,13 @@ Partial Class POSSessionSQL
 
         Dim formatDateString = FormatDateForMySQL(sessionDate)
         Dim formatDateTimeString = FormatDateTimeForMySQL(openSessionDateTime)
-        selectSQL = "Insert Into Session(SessionID, OpenStaffID, ComputerID, ProductLevelID, OpenSessionDateTime, " & _
+        sql = "Insert Into Session(SessionID, OpenStaffID, ComputerID, ProductLevelID, OpenSessionDateTime, " & _
                     " OpenSessionAmount, SessionDate, SessionUpdateDate) Values(" & _
                                     newSessionID & ", " & openStaffID & "," & comID & ", " & productLevelID _
                                     & ", " & formatDateTimeString & ", " & startSessionMoney & _
                                     ", " & formatDateString & ", " & formatDateTimeString & " )"
 
-        dbUtil.sqlExecute(selectSQL, objCnn)
+        dbUtil.sqlExecute(sql, objCnn)
 
         Return newSessionID
     End Function
@@ -302,23 +302,17 @@ Partial Class POSSessionSQL
     End Function
 
     Public Shared Function ListNotCloseYesterdaySessionForComputer(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal comID As Integer, ByVal curDate As Date) As DataTable
-        Dim dt As DataTable
-
         Dim selectSQL As String
         selectSQL = "Select * From Session Where ComputerID = " & comID & " AND CloseSessionDateTime Is Null AND " & _
                     "   SessionDate < " & FormatDateForMySQL(curDate)
-        dt = dbUtil.List(selectSQL, objCnn)
-        Return dt
+        Return dbUtil.List(selectSQL, objCnn)
     End Function
 
     Public Shared Function ListNotCloseYesterdaySessionEndDayForShop(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal shopID As Integer, ByVal curDate As Date) As DataTable
-        Dim dt As DataTable
-
         Dim selectSQL As String
         selectSQL = "Select * From SessionEndDayDetail Where ProductLevelID = " & shopID & " AND IsEndDay = 0 AND " & _
                     "SessionDate < " & FormatDateForMySQL(curDate)
-        dt = dbUtil.List(selectSQL, objCnn)
-        Return dt
+        Return dbUtil.List(selectSQL, objCnn)
     End Function
 
     Public Shared Function IsThisSessionOnlyOneInDay(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal currentSessionID As Integer, ByVal currentSessionComputerID As Integer, ByVal sessionDate As String, ByVal shopID As Integer) As Decimal

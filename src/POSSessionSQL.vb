@@ -101,7 +101,7 @@ Partial Class POSSessionSQL
         Dim sql As String
         Dim str As String
         Dim auxField As String
-        Dim auxTable As String
+        Dim auxGroupBy As String
         If transStatus <> "" Then
             str = " AND sd.TransactionStatusID IN (" & transStatus & ") "
         Else
@@ -109,10 +109,10 @@ Partial Class POSSessionSQL
         End If
         If isGroupByComputerID Then
             auxField = ", sd.SessionComputerID as ComputerID "
-            auxTable = ", sd.SessionComputerID "
+            auxGroupBy = ", sd.SessionComputerID "
         Else
             auxField = " "
-            auxTable = " "
+            auxGroupBy = " "
         End If
         sql = "Select " & _
     "IF (pt.IsDisplayNameByOriginalPayType <> 0 AND pd.SmartCardType <> 0, pd.SmartCardType, pt.TypeID) as TypeID, " & _
@@ -133,7 +133,7 @@ Partial Class POSSessionSQL
     "Group by " & _
     "IF (pt.IsDisplayNameByOriginalPayType <> 0 AND pd.SmartCardType <> 0, pd.SmartCardType, pt.TypeID), " & _
     " pt.PayType, pt.IsSale, pt.ConvertPayTypeTo " & _
-    auxTable & _
+    auxGroupBy & _
     "Order by TypeID "
         Return dbUtil.List(sql, objCnn)
     End Function
@@ -142,19 +142,19 @@ Partial Class POSSessionSQL
         Dim sql As String
         Dim str As String
         Dim auxField As String
-        Dim auxTable As String
+        Dim auxGroupBy As String
         If transStatus <> "" Then
             str = " AND sd.TransactionStatusID IN (" & transStatus & ") "
         Else
             str = " "
         End If
         auxField = ""
-        auxTable = ""
+        auxGroupBy = ""
         ' CurrencyFormat is added to both the select and the group list only when the column
         ' exists, so the query still runs on schemas without it.
         If POSDBSQLFront.POSUtilSQL.IsFieldNameExist(dbUtil, objCnn, "ExchangeRate_Currency", "CurrencyFormat") Then
             auxField &= ", ec.CurrencyFormat "
-            auxTable &= ", ec.CurrencyFormat "
+            auxGroupBy &= ", ec.CurrencyFormat "
         End If
         sql = "Select " & _
           "ec.CurrencyID, ec.CurrencyName, pd.ExchangeRate, pd.MainCurrencyRatio, " & _
@@ -170,7 +170,7 @@ Partial Class POSSessionSQL
            str & _
            "Group by " & _
            "ec.CurrencyID, ec.CurrencyName, pd.ExchangeRate, pd.MainCurrencyRatio " & _
-           auxTable & _
+           auxGroupBy & _
            "Order by ec.Ordering, ec.CurrencyName "
         Return dbUtil.List(sql, objCnn)
     End Function
@@ -302,13 +302,13 @@ Partial Class POSSessionSQL
     Public Shared Function GetPayByCreditMoneySummaryInSession(ByVal dbUtil As CDBUtil, ByVal objCnn As MySql.Data.MySqlClient.MySqlConnection, ByVal sessionComID As Integer, ByVal isGroupByComputer As Boolean, ByVal noDecimalDigitForCalculatePrice As Integer) As DataTable
         Dim sql As String
         Dim auxField As String
-        Dim auxTable As String
+        Dim auxGroupBy As String
         If isGroupByComputer Then
             auxField = ", sd.ComputerID "
-            auxTable = ", sd.ComputerID "
+            auxGroupBy = ", sd.ComputerID "
         Else
             auxField = " "
-            auxTable = " "
+            auxGroupBy = " "
         End If
         sql = "Select " & _
             "pt.TypeID, pt.PayType as PayTypeName, " & _
@@ -325,7 +325,7 @@ Partial Class POSSessionSQL
             " pc.PayTypeID = pt.TypeID AND " & _
             "pc.CreditMoneyStatusID = 2 " & _
             "Group by pt.TypeID, pt.PayType " & _
-            auxTable & _
+            auxGroupBy & _
             "Order by pt.TypeID "
 
         Return dbUtil.List(sql, objCnn)
@@ -362,13 +362,13 @@ Partial Class POSSessionSQL
     Public Shared Function GetDepositTransactionSummaryInSession(ByVal dbUtil As CDBUtil, ByVal objCnn As MySql.Data.MySqlClient.MySqlConnection, ByVal sessionComID As Integer, ByVal depositStatus As String, ByVal isGroupByComputer As Boolean, ByVal noDecimalDigitForCalculatePrice As Integer) As DataTable
         Dim sql As String
         Dim auxField As String
-        Dim auxTable As String
+        Dim auxGroupBy As String
         If isGroupByComputer Then
             auxField = ", sd.ComputerID "
-            auxTable = ", sd.ComputerID "
+            auxGroupBy = ", sd.ComputerID "
         Else
             auxField = " "
-            auxTable = " "
+            auxGroupBy = " "
         End If
         ' Deposits are only summarised when the deposit sale mode is enabled; otherwise an empty
         ' table with no columns is returned.
@@ -404,7 +404,7 @@ Partial Class POSSessionSQL
             " pd.PayTypeID <> " & 1004 & _
             strWhere & _
             "Group by pt.TypeID, pt.PayType " & _
-            auxTable & _
+            auxGroupBy & _
             "Order by pt.TypeID "
             Try
                 Return dbUtil.List(sql, objCnn)
@@ -440,7 +440,7 @@ Partial Class POSSessionSQL
         " pd.PayTypeID <> " & 1004 & _
         strWhere & _
         "Group by pt.TypeID, pt.PayType " & _
-        auxTable & _
+        auxGroupBy & _
         "Order by pt.TypeID "
         Return dbUtil.List(sql, objCnn)
     End Function
