@@ -20,14 +20,14 @@ Partial Module SessionModule
             ByVal sessionForm As Integer, ByVal transStatus As String, ByVal depositStatus As String)
         Dim dtCashOutOrderDetail, dtDepositTranSaleMode, dtPayByCreditMoney, dtPayDetailCache As DataTable
         Dim pttQRVoidTransaction As DataTable
-        Dim startRowDP, startRowCIO As Integer
+        Dim saleModeRow, cashInOutRow As Integer
         Dim dr() As DataRow
         Dim cashInDrawerDetail As New CashInDrawerInSession_Data
-        Dim hasEnterForm, canQuery As Boolean
-        Dim IDforGetLanroriaCashAmount As Integer()
+        Dim isByEachComputer, hasFirstRow As Boolean
+        Dim lanroriaComputerIDList As Integer()
         Dim hasComputerID As Boolean
         Dim i, j, row As Integer
-        Dim strSQL, paymentTypeIDFromPelberaCashFilter As String
+        Dim sessionDateText, pelberaNotIncludeCashOutType As String
         Dim isEndDayRecord As Boolean
 
         ' The list is replaced on every call, so earlier results are discarded.
@@ -36,30 +36,30 @@ Partial Module SessionModule
         Select Case displayType
             Case SessionGlobal.DisplaySessionType.EndDay, SessionGlobal.DisplaySessionType.AllSessionInOneDay
                 Select Case sessionForm
-                    Case 3, 4
-                        hasEnterForm = False
+                    Case SessionGlobal.SESSIONFORM_SYSARIA, SessionGlobal.SESSIONFORM_OISHIBUFFET
+                        isByEachComputer = False
                     Case Else
                         ' Per-computer drawer results are built only for end-day views outside
                         ' session forms 3 and 4, and only when the format asks for amounts by
                         ' each computer.
                         If _sessionFormat.PrintCashInDrawerForEndDay = SessionFormat_Data.PrintCashInDrawerForEndDayType.PrintFromOpneAndCloseAmountByEachComputer Then
-                            hasEnterForm = True
+                            isByEachComputer = True
                         Else
-                            hasEnterForm = False
+                            isByEachComputer = False
                         End If
                 End Select
 
             Case Else
-                hasEnterForm = False
+                isByEachComputer = False
         End Select
 
-        If hasEnterForm = False Then
+        If isByEachComputer = False Then
             ' A single -1 entry yields exactly one drawer result built from the session-level
             ' tables.
-            ReDim IDforGetLanroriaCashAmount(0)
-            IDforGetLanroriaCashAmount(0) = -1
+            ReDim lanroriaComputerIDList(0)
+            lanroriaComputerIDList(0) = -1
         Else
-            ReDim IDforGetLanroriaCashAmount(-1)
+            ReDim lanroriaComputerIDList(-1)
             ' Rows with POSFunction 2 never contribute a computer ID.
             dr = dtSessionDetail.Select("POSFunction NOT IN (2)")
             For i = 0 To dr.Length - 1
@@ -67,16 +67,16 @@ Partial Module SessionModule
                 hasComputerID = False
                 ' This keeps IDs distinct and in first-seen order. The array grows by one
                 ' element for each new ID.
-                For j = 0 To IDforGetLanroriaCashAmount.Length - 1
-                    If dr(i)("ComputerID") = IDforGetLanroriaCashAmount(j) Then
+                For j = 0 To lanroriaComputerIDList.Length - 1
+                    If dr(i)("ComputerID") = lanroriaComputerIDList(j) Then
                         hasComputerID = True
                         Exit For
                     End If
                 Next
 
                 If hasComputerID = False Then
-                    ReDim Preserve IDforGetLanroriaCashAmount(IDforGetLanroriaCashAmount.Length)
-                    IDforGetLanroriaCashAmount(IDforGetLanroriaCashAmount.Length - 1) = CInt(dr(i)("ComputerID"))
+                    ReDim Preserve lanroriaComputerIDList(lanroriaComputerIDList.Length)
+                    lanroriaComputerIDList(lanroriaComputerIDList.Length - 1) = CInt(dr(i)("ComputerID"))
                 End If
             Next
         End If
@@ -85,12 +85,12 @@ Partial Module SessionModule
         ' ComputerID. With a single entry, either the -1 placeholder or only one computer, the
         ' session-wide tables are used unfiltered. With no computers found the list stays
         ' empty.
-        If IDforGetLanroriaCashAmount.Length > 1 Then
+        If lanroriaComputerIDList.Length > 1 Then
             dtPayDetailCache = POSSessionSQL.GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, transStatus, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
             dtDepositTranSaleMode = POSSessionSQL.GetDepositTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, depositStatus, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
             dtPayByCreditMoney = POSSessionSQL.GetPayByCreditMoneySummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
-            paymentTypeIDFromPelberaCashFilter = CStr(3) + ", " + CStr(4)
-            dtCashOutOrderDetail = POSSessionSQL.GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True, False, paymentTypeIDFromPelberaCashFilter, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
+            pelberaNotIncludeCashOutType = CStr(3) + ", " + CStr(4)
+            dtCashOutOrderDetail = POSSessionSQL.GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True, False, pelberaNotIncludeCashOutType, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
             If clsUtilData.POSPTTProperty.HasLoyaltyFeature Then
                 pttQRVoidTransaction = POSSessionSQL.PTT_GetSummaryVoidManualQRPaymentInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True)
             Else
@@ -111,7 +111,7 @@ Partial Module SessionModule
             End If
         End If
 
-        For i = 0 To IDforGetLanroriaCashAmount.Length - 1
+        For i = 0 To lanroriaComputerIDList.Length - 1
 
             cashInDrawerDetail = New CashInDrawerInSession_Data
             ' The entry is added before it is filled. Later assignments still show up in the
@@ -122,18 +122,18 @@ Partial Module SessionModule
             cashInDrawerDetail.OpenAmount = 0
             cashInDrawerDetail.CloseAmount = 0
 
-            If hasEnterForm Then
-                canQuery = False
+            If isByEachComputer Then
+                hasFirstRow = False
 
                 For j = 0 To dtSessionDetail.Rows.Count - 1
                     ' In per-computer mode the opening amount comes from the first matching
                     ' session row and the closing amount from the last. For example, rows
                     ' 1000/1500 then 1500/2300 give open 1000 and close 2300.
-                    If dtSessionDetail.Rows(j)("ComputerID") = IDforGetLanroriaCashAmount(i) Then
-                        If canQuery = False Then
+                    If dtSessionDetail.Rows(j)("ComputerID") = lanroriaComputerIDList(i) Then
+                        If hasFirstRow = False Then
                             cashInDrawerDetail.ComputerName = CStr(dtSessionDetail.Rows(j)("ComputerName"))
                             cashInDrawerDetail.OpenAmount = CDec(dtSessionDetail.Rows(j)("OpenSessionAmount"))
-                            canQuery = True
+                            hasFirstRow = True
                         End If
 
                         cashInDrawerDetail.CloseAmount = CDec(dtSessionDetail.Rows(j)("CloseSessionAmount"))
@@ -148,7 +148,7 @@ Partial Module SessionModule
                             ' supplies the opening amount, and its date and ProductLevelID
                             ' drive the closing cash query. Only when no such row exists are
                             ' all rows summed.
-                            Case 6
+                            Case SessionGlobal.SESSIONFORM_MELVILOR
                                 isEndDayRecord = False
                                 For j = 0 To dtSessionDetail.Rows.Count - 1
 
@@ -157,8 +157,8 @@ Partial Module SessionModule
                                         'ใช้ยอดเปิด และเปิดเงินสด ตามบิลสุดท้ายเลย
                                         cashInDrawerDetail.OpenAmount = CDec(dtSessionDetail.Rows(j)("OpenSessionAmount"))
 
-                                        strSQL = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtSessionDetail.Rows(j)("SessionDate"))
-                                        cashInDrawerDetail.CloseAmount = POSSessionSQL.GetMelvilorCashAmount(clsVariable.POSDBUtil, clsVariable.POSConn, strSQL, dtSessionDetail.Rows(j)("ProductLevelID"))
+                                        sessionDateText = pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtSessionDetail.Rows(j)("SessionDate"))
+                                        cashInDrawerDetail.CloseAmount = POSSessionSQL.GetMelvilorCashAmount(clsVariable.POSDBUtil, clsVariable.POSConn, sessionDateText, dtSessionDetail.Rows(j)("ProductLevelID"))
                                         isEndDayRecord = True
                                         Exit For
                                     End If
@@ -196,8 +196,8 @@ Partial Module SessionModule
             End If
 
             'ยอดขายสุทธิ
-            If IDforGetLanroriaCashAmount.Length > 1 Then
-                dr = dtPayDetailCache.Select("ComputerID = " + IDforGetLanroriaCashAmount(i).ToString)
+            If lanroriaComputerIDList.Length > 1 Then
+                dr = dtPayDetailCache.Select("ComputerID = " + lanroriaComputerIDList(i).ToString)
             Else
                 dr = dtSessionPayType.Select()
             End If
@@ -214,12 +214,12 @@ Partial Module SessionModule
             'เงินสด
             'ยอดขาย
             cashInDrawerDetail.CashFromDepositSaleMode = 0
-            For startRowDP = 0 To clsUtilData.POSShopSaleModeProperty.Rows.Count - 1
+            For saleModeRow = 0 To clsUtilData.POSShopSaleModeProperty.Rows.Count - 1
 
                 ' Deposit cash is only taken when the shop has sale mode 4 configured.
-                If clsUtilData.POSShopSaleModeProperty.Rows(startRowDP)("SaleMode") = 4 Then
-                    If IDforGetLanroriaCashAmount.Length > 1 Then
-                        dr = dtDepositTranSaleMode.Select("ComputerID = " + IDforGetLanroriaCashAmount(i).ToString)
+                If clsUtilData.POSShopSaleModeProperty.Rows(saleModeRow)("SaleMode") = 4 Then
+                    If lanroriaComputerIDList.Length > 1 Then
+                        dr = dtDepositTranSaleMode.Select("ComputerID = " + lanroriaComputerIDList(i).ToString)
                     Else
                         dr = dtSessionDepositTransaction.Select()
                     End If
@@ -238,8 +238,8 @@ Partial Module SessionModule
 
             'สำหรับเติมเครดิต
             cashInDrawerDetail.CashFromCreditMoney = 0
-            If IDforGetLanroriaCashAmount.Length > 1 Then
-                dr = dtPayByCreditMoney.Select("ComputerID = " + IDforGetLanroriaCashAmount(i).ToString)
+            If lanroriaComputerIDList.Length > 1 Then
+                dr = dtPayByCreditMoney.Select("ComputerID = " + lanroriaComputerIDList(i).ToString)
             Else
                 dr = dtSessionPayByCM.Select()
             End If
@@ -254,38 +254,38 @@ Partial Module SessionModule
             cashInDrawerDetail.CashOutAmount = 0
             cashInDrawerDetail.CashOutFromDepositCashAmount = 0
             If clsUtilData.POSHasCashOutFeature Then
-                If IDforGetLanroriaCashAmount.Length > 1 Then
+                If lanroriaComputerIDList.Length > 1 Then
                     ' Cash-in/out rows are matched on SessionComputerID, not ComputerID like
                     ' the other tables.
-                    dr = dtCashOutOrderDetail.Select("SessionComputerID = " + IDforGetLanroriaCashAmount(i).ToString)
+                    dr = dtCashOutOrderDetail.Select("SessionComputerID = " + lanroriaComputerIDList(i).ToString)
                 Else
                     dr = dtSessionCashOut.Select()
                 End If
 
-                For startRowCIO = 0 To dr.Count - 1
+                For cashInOutRow = 0 To dr.Count - 1
                     ' DBNull is written back as 0 into the row itself, so the table holds 0
                     ' afterwards for any later reader.
-                    If IsDBNull(dr(startRowCIO)("CashMovement")) Then
-                        dr(startRowCIO)("CashMovement") = 0
+                    If IsDBNull(dr(cashInOutRow)("CashMovement")) Then
+                        dr(cashInOutRow)("CashMovement") = 0
                     End If
 
-                    If IsDBNull(dr(startRowCIO)("CashOutPrice")) Then
-                        dr(startRowCIO)("CashOutPrice") = 0
+                    If IsDBNull(dr(cashInOutRow)("CashOutPrice")) Then
+                        dr(cashInOutRow)("CashOutPrice") = 0
                     End If
 
                     ' CashOutType 5 is kept in its own total. Every other type counts as cash
                     ' in only when CashMovement is 1, and as cash out otherwise.
-                    Select Case dr(startRowCIO)("CashOutType")
+                    Select Case dr(cashInOutRow)("CashOutType")
                         Case 5
                             ' Each amount is CashMovement times CashOutPrice, so the sign
                             ' comes from CashMovement. A row with movement -1 and price 200
                             ' adds -200.
-                            cashInDrawerDetail.CashOutFromDepositCashAmount += (dr(startRowCIO)("CashMovement") * dr(startRowCIO)("CashOutPrice"))
+                            cashInDrawerDetail.CashOutFromDepositCashAmount += (dr(cashInOutRow)("CashMovement") * dr(cashInOutRow)("CashOutPrice"))
                         Case Else
-                            If dr(startRowCIO)("CashMovement") = 1 Then
-                                cashInDrawerDetail.CashInAmount += (dr(startRowCIO)("CashMovement") * dr(startRowCIO)("CashOutPrice"))
+                            If dr(cashInOutRow)("CashMovement") = 1 Then
+                                cashInDrawerDetail.CashInAmount += (dr(cashInOutRow)("CashMovement") * dr(cashInOutRow)("CashOutPrice"))
                             Else
-                                cashInDrawerDetail.CashOutAmount += (dr(startRowCIO)("CashMovement") * dr(startRowCIO)("CashOutPrice"))
+                                cashInDrawerDetail.CashOutAmount += (dr(cashInOutRow)("CashMovement") * dr(cashInOutRow)("CashOutPrice"))
                             End If
 
                     End Select
@@ -298,8 +298,8 @@ Partial Module SessionModule
             ' Without the loyalty feature this table is empty, so the void amount stays 0.
             If pttQRVoidTransaction.Rows.Count <> 0 Then
 
-                If IDforGetLanroriaCashAmount.Length > 1 Then
-                    dr = pttQRVoidTransaction.Select("ComputerID = " + IDforGetLanroriaCashAmount(i).ToString)
+                If lanroriaComputerIDList.Length > 1 Then
+                    dr = pttQRVoidTransaction.Select("ComputerID = " + lanroriaComputerIDList(i).ToString)
 
                     If dr.Length > 0 Then
                         For row = 0 To dr.Length - 1
@@ -355,7 +355,7 @@ Partial Module SessionModule
     Private Sub InsertPayByCreditCardDetail(ByVal clsVariable As ClassGlobalVariable)
         Dim creditCardTypeList As New ArrayList
         Dim newCreditCardSummay As New CreditcardSummary_Data
-        Dim hasType As Boolean
+        Dim isNewCardType As Boolean
         Dim i As Integer
         Dim sAmount, sPrice, sCreditSummaryType As String
 
@@ -380,16 +380,16 @@ Partial Module SessionModule
 
             ' The first row always starts a group.
             If i = 0 Then
-                hasType = True
+                isNewCardType = True
             Else
                 If newCreditCardSummay.CreditCardType = dtSessionPayByCreditCardDetail.Rows(i)("CCTypeID") Then
-                    hasType = False
+                    isNewCardType = False
                 Else
-                    hasType = True
+                    isNewCardType = True
                 End If
             End If
 
-            If hasType Then
+            If isNewCardType Then
                 newCreditCardSummay = New CreditcardSummary_Data
                 newCreditCardSummay.CreditCardType = dtSessionPayByCreditCardDetail.Rows(i)("CCTypeID")
 
@@ -470,30 +470,30 @@ Partial Module SessionModule
         Dim newCreditCardSummay As New CreditcardSummary_Data
 
         Dim i As Integer
-        Dim sAmount, sPrice, sCreditSummaryType As String
+        Dim sAmount, sPrice, sStaffText As String
 
         For i = 0 To dtSessionPayByCashDetailByPaidStaff.Rows.Count - 1
-            sCreditSummaryType = ""
+            sStaffText = ""
 
             If Not IsDBNull(dtSessionPayByCashDetailByPaidStaff.Rows(i)("StaffCode")) Then
-                sCreditSummaryType = dtSessionPayByCashDetailByPaidStaff.Rows(i)("StaffCode")
+                sStaffText = dtSessionPayByCashDetailByPaidStaff.Rows(i)("StaffCode")
             End If
 
             If Not IsDBNull(dtSessionPayByCashDetailByPaidStaff.Rows(i)("StaffFirstName")) Then
-                sCreditSummaryType &= " " & dtSessionPayByCashDetailByPaidStaff.Rows(i)("StaffFirstName")
+                sStaffText &= " " & dtSessionPayByCashDetailByPaidStaff.Rows(i)("StaffFirstName")
             End If
 
             ' Staff code and first name are joined. If both are missing or blank, the "not
             ' specified" text is used.
-            If Trim(sCreditSummaryType) <> "" Then
-                sCreditSummaryType = " - " + Trim(sCreditSummaryType)
+            If Trim(sStaffText) <> "" Then
+                sStaffText = " - " + Trim(sStaffText)
             Else
-                sCreditSummaryType = " - " + POSLanguageFunction.GetLanguageText(LanguageForm.SESSION_MODULE, LanguageItemForSessionModule.Session_Did_Not_Specifed, "ไม่ระบุ")
+                sStaffText = " - " + POSLanguageFunction.GetLanguageText(LanguageForm.SESSION_MODULE, LanguageItemForSessionModule.Session_Did_Not_Specifed, "ไม่ระบุ")
             End If
 
             sAmount = Format(dtSessionPayByCashDetailByPaidStaff.Rows(i)("NoReceipt"), clsUtilData.StringFormat_Amount)
             sPrice = Format(dtSessionPayByCashDetailByPaidStaff.Rows(i)("TotalPrice"), clsUtilData.StringFormat_Price)
-            InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, sCreditSummaryType, sPrice, sAmount, False, False)
+            InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, sStaffText, sPrice, sAmount, False, False)
         Next
 
 

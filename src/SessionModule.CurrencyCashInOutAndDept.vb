@@ -48,7 +48,7 @@ Partial Module SessionModule
         ' when the table is empty.
         If dtSessionCashInOut.Rows.Count <= 0 Then Exit Sub
 
-        Dim dclAmount, stAddAmount As Decimal
+        Dim dclAmount, totalCashOutQuantity As Decimal
         Dim strText, strText2, strText3 As String
         Dim i, x As Integer
         Dim dr() As DataRow
@@ -73,8 +73,8 @@ Partial Module SessionModule
 
                 ' Program property 74 set to 99 prints one summary line per pass with the
                 ' summed count. Any other value prints one line per row and then a total.
-                If GetProgramPropertyValue(clsUtilData.POSProgramPropertyList, 74, 0) = 99 Then
-                    stAddAmount = 0
+                If GetProgramPropertyValue(clsUtilData.POSProgramPropertyList, 74, 0) = SESSIONFORM_NOTPRINTREPORT Then
+                    totalCashOutQuantity = 0
 
                     For i = 0 To dr.Length - 1
                         ' Null values are replaced in the DataRow itself, so the caller's
@@ -94,19 +94,19 @@ Partial Module SessionModule
                         ' The order amount is used only when the option is on and the column
                         ' exists. Otherwise CashOutAmount is summed.
                         If clsVariable.CashOutDisplayCashoutOrderAmount And dtSessionCashInOut.Columns.Contains("CashOutOrderAmount") Then
-                            stAddAmount += dr(i)("CashOutOrderAmount")
+                            totalCashOutQuantity += dr(i)("CashOutOrderAmount")
                         Else
-                            stAddAmount += dr(i)("CashOutAmount")
+                            totalCashOutQuantity += dr(i)("CashOutAmount")
                         End If
                     Next
 
                     If x = 0 Then
                         strText2 = POSLanguageFunction.GetLanguageText(27, 157, "Total Deposit Cash")
-                        strText = Format(stAddAmount, clsUtilData.StringFormat_Amount)
+                        strText = Format(totalCashOutQuantity, clsUtilData.StringFormat_Amount)
                         strText3 = Format(dclTotalDepositCash, clsUtilData.StringFormat_Price)
                     Else
                         strText2 = POSLanguageFunction.GetLanguageText(27, 107, "Cash In/Out ทั้งหมด")
-                        strText = Format(stAddAmount, clsUtilData.StringFormat_Amount)
+                        strText = Format(totalCashOutQuantity, clsUtilData.StringFormat_Amount)
                         strText3 = Format(dclTotalCashInOut, clsUtilData.StringFormat_Price)
                     End If
                     ' The count goes in the third column, and the money total goes in the

@@ -17,8 +17,8 @@ Partial Module SessionModule
         Dim i As Integer
         Dim prevSaleMode As Integer
         Dim numOfSaleMode As Integer
-        Dim peformanceStr As String
-        Dim saleStr As String
+        Dim priceStr As String
+        Dim amountStr As String
         Dim currentSessionSummary As SessionSummary
 
         'Select summary as call stored from currentShopID only
@@ -59,12 +59,12 @@ Partial Module SessionModule
         currentSessionSummary = New SessionSummary
         For Each productGroupSummary In listProductGroupSummary
             summaryText = productGroupSummary.ProductGroupName
-            saleStr = Format(productGroupSummary.SummaryAmount, clsUtilData.StringFormat_Amount)
-            peformanceStr = Format(productGroupSummary.SummaryPrice, clsUtilData.StringFormat_Price)
+            amountStr = Format(productGroupSummary.SummaryAmount, clsUtilData.StringFormat_Amount)
+            priceStr = Format(productGroupSummary.SummaryPrice, clsUtilData.StringFormat_Price)
             ' Three-column lines take the name, then the price string, then the amount string;
             ' every three-column line here uses this order.
             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, _
-                                           summaryText, peformanceStr, saleStr)
+                                           summaryText, priceStr, amountStr)
             currentSessionSummary.SummaryAmount += productGroupSummary.SummaryAmount
             currentSessionSummary.SummaryPrice += productGroupSummary.SummaryPrice
         Next
@@ -74,10 +74,10 @@ Partial Module SessionModule
         If (currentSessionSummary.SummaryAmount <> 0) Or _
            (currentSessionSummary.SummaryPrice <> 0) Then
             summaryText = POSLanguageFunction.GetLanguageText(27, 75, "Sale Total : ") '"Sale Total : "
-            saleStr = Format(currentSessionSummary.SummaryAmount, clsUtilData.StringFormat_Amount)
-            peformanceStr = Format(currentSessionSummary.SummaryPrice, clsUtilData.StringFormat_Price)
+            amountStr = Format(currentSessionSummary.SummaryAmount, clsUtilData.StringFormat_Amount)
+            priceStr = Format(currentSessionSummary.SummaryPrice, clsUtilData.StringFormat_Price)
             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, _
-                                           summaryText, peformanceStr, saleStr, True, True)
+                                           summaryText, priceStr, amountStr, True, True)
         End If
 
     End Sub
@@ -89,8 +89,8 @@ Partial Module SessionModule
     ''' </summary>
     Private Sub InsertTransactionAndCustomerAverage(ByVal clsVariable As ClassGlobalVariable, ByVal displayType As SessionGlobal.DisplaySessionType)
         Dim currentAverage As Decimal
-        Dim currentTotal As Decimal
-        Dim currentAverageCalculate As Decimal
+        Dim currentCount As Decimal
+        Dim averageBaseAmount As Decimal
         Dim i As Integer
 
         Dim otherText As String
@@ -112,12 +112,12 @@ Partial Module SessionModule
                         ' Before discount adds the discount back. Sale price 900 with discount 100
                         ' gives 1000.
                         Case SessionGlobal.CalculateAveragePriceType.AverageBeforeDiscount
-                            currentAverageCalculate = dtSessionTransSummaryBySaleMode.Rows(i).Item("ReceiptSalePrice") + dtSessionTransSummaryBySaleMode.Rows(i).Item("ReceiptDiscount")
+                            averageBaseAmount = dtSessionTransSummaryBySaleMode.Rows(i).Item("ReceiptSalePrice") + dtSessionTransSummaryBySaleMode.Rows(i).Item("ReceiptDiscount")
 
                         ' Pay price less VAT, service charge, other income and their VAT. Pay 1070
                         ' with ExcludeVAT 70 and the rest 0 gives 1000.
                         Case SessionGlobal.CalculateAveragePriceType.AverageBeforeVATAndServiceCharge
-                            currentAverageCalculate = dtSessionTransSummaryBySaleMode.Rows(i).Item("ReceiptPayPrice") - _
+                            averageBaseAmount = dtSessionTransSummaryBySaleMode.Rows(i).Item("ReceiptPayPrice") - _
                                                       (dtSessionTransSummaryBySaleMode.Rows(i).Item("ExcludeVAT") + _
                                                        dtSessionTransSummaryBySaleMode.Rows(i).Item("ServiceCharge") + _
                                                        dtSessionTransSummaryBySaleMode.Rows(i).Item("OtherIncome") + _
@@ -126,7 +126,7 @@ Partial Module SessionModule
                         ' Any other setting, including after discount, uses the paid price as it
                         ' stands.
                         Case Else
-                            currentAverageCalculate = dtSessionTransSummaryBySaleMode.Rows(i).Item("ReceiptPayPrice")
+                            averageBaseAmount = dtSessionTransSummaryBySaleMode.Rows(i).Item("ReceiptPayPrice")
                     End Select
 
                     ' The Dine In heading for sale mode 1 shows only on coffee shop and bakery
@@ -154,7 +154,7 @@ Partial Module SessionModule
                     End Select
                     ' The heading line shows the base amount itself. The averages below divide
                     ' this same amount.
-                    valueText = Format(currentAverageCalculate, clsUtilData.StringFormat_Price)
+                    valueText = Format(averageBaseAmount, clsUtilData.StringFormat_Price)
                     InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine)
                     InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, otherText, valueText, , True, True)
 
@@ -174,18 +174,18 @@ Partial Module SessionModule
                             ' A null count prints as "-" and is treated as zero, so no average is
                             ' divided out.
                             If Not IsDBNull(dtSessionTransSummaryBySaleMode.Rows(i).Item("TotalTransaction")) Then
-                                currentTotal = dtSessionTransSummaryBySaleMode.Rows(i).Item("TotalTransaction")
+                                currentCount = dtSessionTransSummaryBySaleMode.Rows(i).Item("TotalTransaction")
                                 valueText = dtSessionTransSummaryBySaleMode.Rows(i).Item("TotalTransaction")
                             Else
-                                currentTotal = 0
+                                currentCount = 0
                                 valueText = "-"
                             End If
                             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, otherText, valueText, , True)
                             otherText = POSLanguageFunction.GetLanguageText(27, 82, "Avg. ต่อใบเสร็จ ") '"Avg. ต่อใบเสร็จ "
                             ' A zero count gives an average of 0 instead of a division error. 1000
                             ' over 8 receipts gives 125.
-                            If currentTotal <> 0 Then
-                                currentAverage = currentAverageCalculate / currentTotal
+                            If currentCount <> 0 Then
+                                currentAverage = averageBaseAmount / currentCount
                             Else
                                 currentAverage = 0
                             End If
@@ -202,18 +202,18 @@ Partial Module SessionModule
                                     otherText = POSLanguageFunction.GetLanguageText(27, 84, "จำนวนลูกค้าในรอบนี้") '"จำนวนลูกค้าในรอบนี้"
                             End Select
                             If Not IsDBNull(dtSessionTransSummaryBySaleMode.Rows(i).Item("TotalCustomer")) Then
-                                currentTotal = dtSessionTransSummaryBySaleMode.Rows(i).Item("TotalCustomer")
+                                currentCount = dtSessionTransSummaryBySaleMode.Rows(i).Item("TotalCustomer")
                                 valueText = dtSessionTransSummaryBySaleMode.Rows(i).Item("TotalCustomer")
                             Else
-                                currentTotal = 0
+                                currentCount = 0
                                 valueText = "-"
                             End If
                             InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, otherText, valueText, , True)
                             otherText = POSLanguageFunction.GetLanguageText(27, 85, "Avg. ต่อลูกค้า ") '"Avg. ต่อลูกค้า "
                             ' Same rule per customer: 1000 over 20 customers gives 50, and 0
                             ' customers gives 0.
-                            If currentTotal <> 0 Then
-                                currentAverage = currentAverageCalculate / currentTotal
+                            If currentCount <> 0 Then
+                                currentAverage = averageBaseAmount / currentCount
                             Else
                                 currentAverage = 0
                             End If
@@ -232,13 +232,13 @@ Partial Module SessionModule
                 ' setting, AverageBeforeVATAndServiceCharge included, uses sale price plus
                 ' discount. This differs from the per-sale-mode branch above.
                 If _sessionFormat.AveragePriceType = SessionGlobal.CalculateAveragePriceType.AverageAfterDiscount Then
-                    currentAverageCalculate = dtSessionTransSummary.Rows(0).Item("ReceiptPayPrice")
+                    averageBaseAmount = dtSessionTransSummary.Rows(0).Item("ReceiptPayPrice")
                 Else
-                    currentAverageCalculate = dtSessionTransSummary.Rows(0).Item("ReceiptSalePrice") + dtSessionTransSummary.Rows(0).Item("ReceiptDiscount")
+                    averageBaseAmount = dtSessionTransSummary.Rows(0).Item("ReceiptSalePrice") + dtSessionTransSummary.Rows(0).Item("ReceiptDiscount")
                 End If
                 ' Reuses the same heading text as the combined product group summary.
                 otherText = POSLanguageFunction.GetLanguageText(27, 143, "สรุปการขาย") ' "สรุปการขาย"
-                valueText = Format(currentAverageCalculate, clsUtilData.StringFormat_Price)
+                valueText = Format(averageBaseAmount, clsUtilData.StringFormat_Price)
                 InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine)
                 InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, otherText, valueText, , True)
 
@@ -252,17 +252,17 @@ Partial Module SessionModule
                         End Select
                         'Null total transaction is displayed as "-"
                         If Not IsDBNull(dtSessionTransSummary.Rows(0).Item("TotalTransaction")) Then
-                            currentTotal = dtSessionTransSummary.Rows(0).Item("TotalTransaction")
+                            currentCount = dtSessionTransSummary.Rows(0).Item("TotalTransaction")
                             valueText = dtSessionTransSummary.Rows(0).Item("TotalTransaction")
                         Else
-                            currentTotal = 0
+                            currentCount = 0
                             valueText = "-"
                         End If
 
                         InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, otherText, valueText, , True)
                         otherText = POSLanguageFunction.GetLanguageText(27, 82, "Avg. ต่อใบเสร็จ ") '"Avg. ต่อใบเสร็จ "
-                        If currentTotal <> 0 Then
-                            currentAverage = currentAverageCalculate / currentTotal
+                        If currentCount <> 0 Then
+                            currentAverage = averageBaseAmount / currentCount
                         Else
                             currentAverage = 0
                         End If
@@ -279,17 +279,17 @@ Partial Module SessionModule
                                 otherText = POSLanguageFunction.GetLanguageText(27, 84, "จำนวนลูกค้าในรอบนี้") '"จำนวนลูกค้าในรอบนี้"
                         End Select
                         If Not IsDBNull(dtSessionTransSummary.Rows(0).Item("TotalCustomer")) Then
-                            currentTotal = dtSessionTransSummary.Rows(0).Item("TotalCustomer")
+                            currentCount = dtSessionTransSummary.Rows(0).Item("TotalCustomer")
                             valueText = dtSessionTransSummary.Rows(0).Item("TotalCustomer")
                         Else
-                            currentTotal = 0
+                            currentCount = 0
                             valueText = "-"
                         End If
 
                         InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, otherText, valueText, , True)
                         otherText = POSLanguageFunction.GetLanguageText(27, 85, "Avg. ต่อลูกค้า ") '"Avg. ต่อลูกค้า "
-                        If currentTotal <> 0 Then
-                            currentAverage = currentAverageCalculate / currentTotal
+                        If currentCount <> 0 Then
+                            currentAverage = averageBaseAmount / currentCount
                         Else
                             currentAverage = 0
                         End If

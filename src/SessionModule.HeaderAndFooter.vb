@@ -212,7 +212,7 @@ Partial Module SessionModule
         If GetProgramPropertyValue(clsUtilData.POSProgramPropertyList, 77, 0) = 0 Then
             ' When property 74 is 99, the session's own staff is printed and no Print Date line
             ' follows. Any other value prints viewByStaff and adds a Print Date line.
-            If GetProgramPropertyValue(clsUtilData.POSProgramPropertyList, 74, 0) = 99 Then
+            If GetProgramPropertyValue(clsUtilData.POSProgramPropertyList, 74, 0) = SESSIONFORM_NOTPRINTREPORT Then
                 'Print By
                 If Not bolNotPrintStaffCodeInSession Then
                     strTemp = sessionStaff.szStaffCode & " " & sessionStaff.szStaffFirstName     'ชื่อคนเปิดการขาย

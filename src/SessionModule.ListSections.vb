@@ -159,7 +159,7 @@ Partial Module SessionModule
                 ' Setting 2 prints each product row with its amount and price. Any other value
                 ' hands the row to the department-group summary. Both branches add the row into
                 ' the doc type totals above.
-                If POSShopProperty("PrintStockOnlyInSession") = 2 Then 'print detail in stock only
+                If POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYALLPRODUCT Then 'print detail in stock only
                     PrintText = CStr(selectedStockOnlyListByDocType(j)("ProductName"))
                     Dim amountText As String = Format(selectedStockOnlyListByDocType(j)("TotalAmount"), StringFormat_Amount)
                     Dim priceText As String = Format(selectedStockOnlyListByDocType(j)("TotalSalePrice"), StringFormat_Price)
@@ -251,7 +251,7 @@ Partial Module SessionModule
                 If dtSessionDiscountByPromotion.Rows(i)("PromotionDiscount") = 0 Then
                     ' Only session form 7 shows a zero discount as "-". Every other form prints
                     ' the formatted zero.
-                    If sessionForm = 7 Then  'โชว์เป็น -  (ไม่แสดงตัวเลข 0 )
+                    If sessionForm = SESSIONFORM_MELDEMEX Then  'โชว์เป็น -  (ไม่แสดงตัวเลข 0 )
                         PriceText = "-"
                     Else
                         PriceText = Format(dtSessionDiscountByPromotion.Rows(i)("PromotionDiscount"), StringFormat_Price)
@@ -288,8 +288,8 @@ Partial Module SessionModule
             For i As Integer = 0 To dtSessionQuestionDetail.Rows.Count - 1
 
                 Dim PrintText As String
-                Dim AmountText As String
-                Dim PriceText As String
+                Dim CenterText As String
+                Dim CountText As String
 
                 ' A header is printed each time QDDID differs from the previous row. Rows must
                 ' therefore be grouped by QDDID, or the same question gets a header more than
@@ -306,11 +306,11 @@ Partial Module SessionModule
                 ' Options are indented two spaces under their question. The count goes in the
                 ' right column, and the centre column stays empty.
                 PrintText = "  " & dtSessionQuestionDetail.Rows(i)("OptionName")
-                AmountText = ""
-                PriceText = Format(dtSessionQuestionDetail.Rows(i)("NoQuestion"), StringFormat_Amount)
+                CenterText = ""
+                CountText = Format(dtSessionQuestionDetail.Rows(i)("NoQuestion"), StringFormat_Amount)
 
 
-                InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, PrintText, PriceText, AmountText, False, False)  'ADD OPTION LINE
+                InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, PrintText, CountText, CenterText, False, False)  'ADD OPTION LINE
             Next
         End If
     End Sub
@@ -324,7 +324,7 @@ Partial Module SessionModule
 
 
         Dim thisSaleModeIndex As Integer = -1
-        Dim netAmountTotal As Decimal = 0
+        Dim saleModeNetAmount As Decimal = 0
 
         ' The first entry whose SaleMode matches is used. If none matches, no mode detail is
         ' printed and only the grand total can appear.
@@ -372,7 +372,7 @@ Partial Module SessionModule
                 InsertDataIntoPrintSessionList(_printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, SaleModeText, PriceText, AmountText, False, True)
             End If
             ' The return value is this mode's net only, not the sum over all modes.
-            netAmountTotal += saleNetAmount
+            saleModeNetAmount += saleNetAmount
         End If
 
         'insert sale mode total
@@ -422,7 +422,7 @@ Partial Module SessionModule
         End If
 
 
-        Return netAmountTotal
+        Return saleModeNetAmount
 
     End Function
 

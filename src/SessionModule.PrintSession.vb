@@ -51,11 +51,11 @@ Partial Module SessionModule
         If printAccountInfo Then
             ' The flag from the caller can only be turned off here, never on. Any feature value
             ' other than 0, 1 or 2 leaves it as passed.
-            Dim hasBankAccountType As Object = clsUtilData.POSShopProperty("HasBankAccountFeature")
+            Dim bankAccountFeatureType As Object = clsUtilData.POSShopProperty("HasBankAccountFeature")
 
-            If hasBankAccountType = 0 Then 'No Print Account Detail
+            If bankAccountFeatureType = 0 Then 'No Print Account Detail
                 printAccountInfo = False
-            ElseIf hasBankAccountType = 1 Then  'Have Bank Account Type 1 (accounting period)
+            ElseIf bankAccountFeatureType = SessionGlobal.BANKACCOUNT_BYSESSION Then  'Have Bank Account Type 1 (accounting period)
                 ' Type 1 reports per accounting period, so deposit details go with all-session,
                 ' close and complete prints and the explicit bank-detail print.
                 Select Case displayType
@@ -67,7 +67,7 @@ Partial Module SessionModule
                     Case Else
                         printAccountInfo = False
                 End Select
-            ElseIf hasBankAccountType = 2 Then   'Have Bank Account Type 2 (EndDay Period)  Print Account Detail When Print All Session In Day and End Day,and PrintBankAccountDetail
+            ElseIf bankAccountFeatureType = SessionGlobal.BANKACCOUNT_BYENDDAY Then   'Have Bank Account Type 2 (EndDay Period)  Print Account Detail When Print All Session In Day and End Day,and PrintBankAccountDetail
                 ' Type 2 reports per end-of-day period, so deposit details go with all-session and
                 ' end-day prints and the explicit bank-detail print.
                 Select Case displayType
@@ -161,31 +161,31 @@ Partial Module SessionModule
             Dim sessionDataList As List(Of PrintSession_Data)
 
             Dim i, j As Integer
-            Dim isBypassPrint As Boolean
+            Dim isPrintList As Boolean
 
             ' Pass 0 prints the session list and pass 1 the bank-deposit list. Each pass ends with
             ' its own feed and cut, so they come out as two separate slips in that order.
             For j = 0 To 1
-                isBypassPrint = False
+                isPrintList = False
                 If j = 0 Then
                     sessionDataList = SessionGlobal._printSessionList
                     If printSession Then
                         If sessionDataList.Count > 0 Then
-                            isBypassPrint = True
+                            isPrintList = True
                         End If
                     End If
                 Else
                     sessionDataList = SessionGlobal._printBankAccountList
                     If printAccountInfo Then
                         If sessionDataList.Count > 0 Then
-                            isBypassPrint = True
+                            isPrintList = True
                         End If
                     End If
                 End If
 
-                ' A list is printed only when isBypassPrint is True, which needs both its flag
+                ' A list is printed only when isPrintList is True, which needs both its flag
                 ' from the caller and at least one line in the list.
-                If isBypassPrint = True Then
+                If isPrintList = True Then
                     With sessionDataList
                         For i = 0 To .Count - 1
                             ' Line types not listed here are skipped without output.
@@ -259,8 +259,7 @@ Partial Module SessionModule
 
     Friend Sub PrepareBankAccountInformationForThisSession(ByVal clsVariable As ClassGlobalVariable, ByVal printStaffInfo As Data_StaffDetail)
         ' The print time comes from the database server, not the register clock.
-        Dim printDateTime As Date = POSDBSQLFront.POSUtilSQL.GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn)
-        PrepareBankAccountInformationForThisSession(clsVariable, printStaffInfo, printDateTime)
+        PrepareBankAccountInformationForThisSession(clsVariable, printStaffInfo, POSDBSQLFront.POSUtilSQL.GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
     End Sub
     Friend Sub PrepareBankAccountInformationForThisSession(ByVal clsVariable As ClassGlobalVariable, ByVal printStaffInfo As Data_StaffDetail, ByVal printDateTime As Date)
 
@@ -268,8 +267,7 @@ Partial Module SessionModule
             Exit Sub
         End If
 
-        Dim sessionAccountInfoList As List(Of Data_SessionAccountInfo) = GetSessionBankAccountInfoList(clsVariable, SessionGlobal.dtSessionBankAccountInfo)
-        PrepareBankAccountInformation(clsVariable, sessionAccountInfoList, printStaffInfo, printDateTime)
+        PrepareBankAccountInformation(clsVariable, GetSessionBankAccountInfoList(clsVariable, SessionGlobal.dtSessionBankAccountInfo), printStaffInfo, printDateTime)
 
     End Sub
 
@@ -294,7 +292,7 @@ Partial Module SessionModule
         Dim bankCount As Integer
         Dim sessionAccountData As Data_SessionAccountInfo
         Dim sessionData As Data_SessionInfo
-        Dim reduceAmount As Decimal
+        Dim totalAdjustAmount As Decimal
         For Each sessionAccountData In sessionAccountInfoList
 
             headerText = POSLanguageFunction.GetLanguageText(27, 118, "วันที่") & " " & FormatDateTimeForDisplay(sessionAccountData.AccountDate, clsUtilData.StringFormat_Date, clsUtilData.CurrentCultureString)
@@ -324,27 +322,27 @@ Partial Module SessionModule
             ' The required deposit is AmountInAccount plus both adjustments, signs as stored. For
             ' example, 5,000 with AdjustAmount -200 and AdjustCashChange -500 gives 5,000 - 700 =
             ' 4,300.
-            reduceAmount = 0
+            totalAdjustAmount = 0
             ' ยอด adjust เป็นค่าบวกคือ (+) นำฝาก เพราะจะทำให้ได้ยอดสูงขึ้นกว่า  เป็นค่าลบคือ(-) เงินเบิกจ่าย เพราะจะทำให้ได้ยอดลดลงกว่ายอดปิดรอบ ต้องคิดเลขให้ดี
             If sessionAccountData.AdjustAmount <> 0 Then
                 accountDetailText = POSLanguageFunction.GetLanguageText(27, 123, "ยอดปรับจากบัญชีรอบก่อน")
                 AmountText = Format(sessionAccountData.AdjustAmount, clsUtilData.StringFormat_Price)
                 InsertDataIntoPrintSessionList(SessionGlobal._printBankAccountList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, accountDetailText, AmountText, "", False, False)
-                reduceAmount = reduceAmount + sessionAccountData.AdjustAmount
+                totalAdjustAmount = totalAdjustAmount + sessionAccountData.AdjustAmount
             End If
 
             If sessionAccountData.AdjustCashChange <> 0 Then
                 accountDetailText = POSLanguageFunction.GetLanguageText(27, 124, "นำไปใช้เป็นเงินทอน")
                 AmountText = Format(sessionAccountData.AdjustCashChange, clsUtilData.StringFormat_Price)
                 InsertDataIntoPrintSessionList(SessionGlobal._printBankAccountList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, accountDetailText, AmountText, "", False, False)
-                reduceAmount = reduceAmount + sessionAccountData.AdjustCashChange
+                totalAdjustAmount = totalAdjustAmount + sessionAccountData.AdjustCashChange
             End If
 
             ' When the adjustments cancel each other (for example +300 and -300), both are printed
             ' but this total line is not.
-            If reduceAmount <> 0 Then
+            If totalAdjustAmount <> 0 Then
                 accountDetailText = POSLanguageFunction.GetLanguageText(27, 125, "ยอดที่ต้องนำฝากของรอบ")
-                AmountText = Format(sessionAccountData.AmountInAccount + reduceAmount, clsUtilData.StringFormat_Price)
+                AmountText = Format(sessionAccountData.AmountInAccount + totalAdjustAmount, clsUtilData.StringFormat_Price)
                 InsertDataIntoPrintSessionList(SessionGlobal._printBankAccountList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, accountDetailText, AmountText, "", False, False)
             End If
 

@@ -5,87 +5,87 @@ Partial Module SessionModule
     ''' none of the later steps run for them.
     ''' </summary>
     Friend Sub SetSessionDetailIntoDataTableAndCashInDrawer(ByVal clsVariable As ClassGlobalVariable, ByVal sessionID As Integer, ByVal computerID As Integer, ByVal sessionStartDate As String, ByVal sessionEndDate As String, ByVal viewAccountType As ViewReceiptAccountType, ByVal displayType As SessionGlobal.DisplaySessionType, ByVal viewSaleAndStockOnlyType As DisplaySaleAndStockOnlyType, ByVal specificOnlyReceiptWithPayType As String)
-        ' The format code steers the whole routine: 3 and 4 hand off here, 7 enables the
-        ' five-column promotion discount, 6 adds a cash type for day-wide views, and 2 builds the
+        ' The format code steers the whole routine: 3 and 4 hand off here, 7 makes the
+        ' promotion discount list all promotions, 6 adds a cash type for day-wide views, and 2 builds the
         ' mapping summary.
-        Dim threeColumnFormatType As Integer = SessionFormForDisplay(clsVariable, displayType)
-        Dim hasMax5Column As Boolean
-        Select Case threeColumnFormatType
-            Case 3, 4
+        Dim sessionForm As Integer = SessionFormForDisplay(clsVariable, displayType)
+        Dim listAllPromotion As Boolean
+        Select Case sessionForm
+            Case SESSIONFORM_SYSARIA, SESSIONFORM_OISHIBUFFET
                 ' Exit Sub skips the temp-table build, the cash-in-drawer step and
                 ' DropSessionTempTable, so the routine called here has to cover those itself.
-                SetSysariaSessionDetailIntoDataTable(clsVariable, sessionID, computerID, sessionStartDate, sessionEndDate, viewAccountType, displayType, threeColumnFormatType)
+                SetSysariaSessionDetailIntoDataTable(clsVariable, sessionID, computerID, sessionStartDate, sessionEndDate, viewAccountType, displayType, sessionForm)
                 Exit Sub
-            Case 7 '16Column
-                ' hasMax5Column stays False for every format except 7 and is only read by
+            Case SESSIONFORM_MELDEMEX '16Column
+                ' listAllPromotion stays False for every format except 7 and is only read by
                 ' GetDiscountSummaryByPromotion.
-                hasMax5Column = True
+                listAllPromotion = True
         End Select
 
         'Don't have to create new Session Function
         Dim hasReceiptAccountB As Boolean = False
-        Dim firstAccountCode As String = ""
+        Dim notIncludeDocType As String = ""
         Select Case viewAccountType
             Case ViewReceiptAccountType.AccountA
-                firstAccountCode = CStr(4)
+                notIncludeDocType = "4"
                 ' Account B is only added while viewing account A and only when the receipt
-                ' account type is 2. Any other view type leaves firstAccountCode empty and
+                ' account type is 2. Any other view type leaves notIncludeDocType empty and
                 ' hasReceiptAccountB False.
                 If FrontUtil.clsUtilData.POS2ReceiptAccountType = 2 Then
                     hasReceiptAccountB = True
                 End If
             Case ViewReceiptAccountType.AccountB
-                firstAccountCode = CStr(8)
+                notIncludeDocType = "8"
         End Select
-        Dim in3ColumnCoAccountFormatMode As Integer
-        ' The same check also sets sumColumnSaleCode (3 or 1) below. Keep the two in step:
+        Dim groupBySaleMode As Integer
+        ' The same check also sets saleSummaryType (3 or 1) below. Keep the two in step:
         ' group-all-sale mode gives 2 and 3, anything else gives 0 and 1.
         If _sessionFormat.DisplaySessionProductType = SessionFormat_Data.DisplaySessionProduct.DisplayByGroupAllSaleMode Then
-            in3ColumnCoAccountFormatMode = 2  'Not Quickly Food
+            groupBySaleMode = GROUPSUMMARYSESSION_FORALLSALEMODE  'Not Quickly Food
         Else
-            in3ColumnCoAccountFormatMode = 0 'Not Quickly Food
+            groupBySaleMode = GROUPSUMMARYSESSION_FOREACHSALEMODE 'Not Quickly Food
         End If
-        Dim payTypeIDForGetDisplaySale As String = ""  'WI20120420
-        Dim payTypeIDForGetDisplayStockOnly As String = ""
-        Dim allPayTypeID As String = ""
+        Dim voidTransStatus As String = ""  'WI20120420
+        Dim stockOnlyTransStatus As String = ""
+        Dim transStatus As String = ""
         ' The pay type lists are strings joined with ", " so they can be used as lists in the
         ' queries. Combine mode gives "2, 11" and "5, 8, 12, 13". In the default case 11 goes to
-        ' the stock-only queries. In combine and stock-only modes 11 moves into allPayTypeID, and
+        ' the stock-only queries. In combine and stock-only modes 11 moves into transStatus, and
         ' the stock-only list becomes -99 instead.
         Select Case viewSaleAndStockOnlyType
             Case DisplaySaleAndStockOnlyType.CombineSaleAndStockOnlyTransaction
-                payTypeIDForGetDisplayStockOnly = "- 99"
+                stockOnlyTransStatus = "- 99"
                 ' The & operator turns the numbers into text, so the result is the string "2, 11".
-                allPayTypeID = 2 & ", " & 11
-                payTypeIDForGetDisplaySale = 5 & ", " & 8 & ", " & 12 & ", " & 13
+                transStatus = 2 & ", " & 11
+                voidTransStatus = 5 & ", " & 8 & ", " & 12 & ", " & 13
             Case DisplaySaleAndStockOnlyType.OnlySaleTransaction
-                payTypeIDForGetDisplayStockOnly = "-99"
-                ' The integer is stored as the string "2". Every query here receives allPayTypeID
+                stockOnlyTransStatus = "-99"
+                ' The integer is stored as the string "2". Every query here receives transStatus
                 ' as text.
-                allPayTypeID = 2
-                payTypeIDForGetDisplaySale = 5 & ", " & 8
+                transStatus = 2
+                voidTransStatus = 5 & ", " & 8
             Case DisplaySaleAndStockOnlyType.OnlyStockOnlyTransaction
-                payTypeIDForGetDisplayStockOnly = "-99"
-                allPayTypeID = 11
-                payTypeIDForGetDisplaySale = 12 & ", " & 13 'To Get Without Record
+                stockOnlyTransStatus = "-99"
+                transStatus = 11
+                voidTransStatus = 12 & ", " & 13 'To Get Without Record
             Case Else
-                payTypeIDForGetDisplayStockOnly = 11
-                allPayTypeID = 2
-                payTypeIDForGetDisplaySale = 5 & ", " & 8
+                stockOnlyTransStatus = 11
+                transStatus = 2
+                voidTransStatus = 5 & ", " & 8
         End Select
 
         'WI20120328
-        Dim transactionTypeID As String = 1 & ", " & 5
-        ' transactionTypeID ("1, 5") goes to the sale, department and discount queries.
-        ' orderTransactionTypeID ("1, 3, 2") is used only for deposits and the cash-in-drawer
+        Dim orderStatus As String = 1 & ", " & 5
+        ' orderStatus ("1, 5") goes to the sale, department and discount queries.
+        ' depositStatus ("1, 3, 2") is used only for deposits and the cash-in-drawer
         ' step.
-        Dim orderTransactionTypeID As String = 1 & ", " & 3 & ", " & 2
+        Dim depositStatus As String = 1 & ", " & 3 & ", " & 2
         Dim bolPrintStockOnlyInSession As Boolean
         ' Any exception while reading or comparing the property switches stock-only printing off.
         ' The value 2 selects the all-product stock-only and redeem summaries. The value 1 adds
         ' the department and product breakdowns.
         Try
-            If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") <> 0 Then
+            If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") <> STOCKONLYINSESSSION_NOTDISPLAY Then
                 bolPrintStockOnlyInSession = True
             Else
                 bolPrintStockOnlyInSession = False
@@ -99,26 +99,26 @@ Partial Module SessionModule
             _sessionFormat.NoDecimalDigitForCalculatePrice = 6
         End If
 
-        Dim displayProductGroupID As String = ""
-        Dim strDisplayPayTypeID As String = "" 'ClickDisplayPayTypeOnly
+        Dim productGroupIDNotIn As String = ""
+        Dim payTypeIDNotIn As String = "" 'ClickDisplayPayTypeOnly
         ' Both strings are passed on to the temp-table build and to the void-order and
         ' previous-session queries. This call and the build after it must stay ahead of every Get
         ' call below, and the drop at the end must stay last.
-        GetProductGroupIDAndPayTypeIDNotIncludeInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.dtProductGroupField, displayProductGroupID, strDisplayPayTypeID)  'For Close Session
+        GetProductGroupIDAndPayTypeIDNotIncludeInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.dtProductGroupField, productGroupIDNotIn, payTypeIDNotIn)  'For Close Session
 
         'Modify SQL For Close Session
-        SQLTempOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.dtOrderTransactionField, FrontUtil.clsUtilData.dtProductGroupField, sessionID, computerID, sessionStartDate, sessionEndDate, FrontUtil.clsUtilData.POSShopID, FrontUtil.clsUtilData.POSComputerID, bolPrintStockOnlyInSession, FrontUtil.clsUtilData.POSHasRedeemPoint, firstAccountCode, hasReceiptAccountB, specificOnlyReceiptWithPayType, displayProductGroupID, strDisplayPayTypeID, _sessionFormat.NoDecimalDigitForCalculatePrice)
+        SQLTempOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.dtOrderTransactionField, FrontUtil.clsUtilData.dtProductGroupField, sessionID, computerID, sessionStartDate, sessionEndDate, FrontUtil.clsUtilData.POSShopID, FrontUtil.clsUtilData.POSComputerID, bolPrintStockOnlyInSession, FrontUtil.clsUtilData.POSHasRedeemPoint, notIncludeDocType, hasReceiptAccountB, specificOnlyReceiptWithPayType, productGroupIDNotIn, payTypeIDNotIn, _sessionFormat.NoDecimalDigitForCalculatePrice)
 
-        Dim sumColumnSaleCode As Integer
+        Dim saleSummaryType As Integer
         If _sessionFormat.DisplaySessionProductType = SessionFormat_Data.DisplaySessionProduct.DisplayByGroupAllSaleMode Then
-            sumColumnSaleCode = 3
+            saleSummaryType = SALESUMMARYSESSION_BYALLSALEMODE
         Else
-            sumColumnSaleCode = 1
+            saleSummaryType = SALESUMMARYSESSION_BYSALEMODE
         End If
 
-        dtSummarySession = GetSaleSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID, sumColumnSaleCode, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName) 'No Quickly Food, Have Void
+        dtSummarySession = GetSaleSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus, saleSummaryType, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName) 'No Quickly Food, Have Void
 
-        dtSummarySessionOther = GetSaleSummaryOtherProductInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID, sumColumnSaleCode, _sessionFormat.PrintOtherProductDetail)
+        dtSummarySessionOther = GetSaleSummaryOtherProductInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus, saleSummaryType, _sessionFormat.PrintOtherProductDetail)
 
         'WI20120117 Correct The Pay Type Of Stock Only
         'Change Order Of The Process
@@ -131,14 +131,14 @@ Partial Module SessionModule
             dtSessionStockOnlySummary = New DataTable()
             dtSessionStockOnlySummaryOther = New DataTable()
         Else
-            If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") = 2 Then
+            If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYALLPRODUCT Then
                 ' Value 2 takes the per-product summary. Any other non-zero value takes the group
                 ' summary with sum column 2.
-                dtSessionStockOnlySummary = GetSaleAllProductSummaryDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, payTypeIDForGetDisplayStockOnly, transactionTypeID, 1, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+                dtSessionStockOnlySummary = GetSaleAllProductSummaryDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, stockOnlyTransStatus, orderStatus, GROUPSUMMARYSESSION_FOROTHERRECEIPT, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
             Else
-                dtSessionStockOnlySummary = GetSaleSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, payTypeIDForGetDisplayStockOnly, transactionTypeID, 2, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName)
+                dtSessionStockOnlySummary = GetSaleSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, stockOnlyTransStatus, orderStatus, SALESUMMARYSESSION_BYRECEIPT, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName)
             End If
-            dtSessionStockOnlySummaryOther = GetSaleSummaryOtherProductInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, payTypeIDForGetDisplayStockOnly, transactionTypeID, 2, False)  'Other Product Have Only 1 Row And Not Set In Program Property
+            dtSessionStockOnlySummaryOther = GetSaleSummaryOtherProductInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, stockOnlyTransStatus, orderStatus, SALESUMMARYSESSION_BYRECEIPT, False)  'Other Product Have Only 1 Row And Not Set In Program Property
         End If
 
         Dim bolOtherSaleExist As Boolean
@@ -165,13 +165,13 @@ Partial Module SessionModule
             End If
         End If
 
-        ' The redeem summary filters on allPayTypeID, not on the stock-only list. Its last flag
+        ' The redeem summary filters on transStatus, not on the stock-only list. Its last flag
         ' follows the same value-2 rule as the stock-only summary.
         If FrontUtil.clsUtilData.POSHasRedeemPoint = True Then
-            If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") = 2 Then
-                dtSessionRedeemSummary = GetRedeemSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, False, True, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+            If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYALLPRODUCT Then
+                dtSessionRedeemSummary = GetRedeemSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, False, True, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
             Else
-                dtSessionRedeemSummary = GetRedeemSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, False, False, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+                dtSessionRedeemSummary = GetRedeemSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, False, False, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
             End If
         Else
             dtSessionRedeemSummary = New DataTable()
@@ -183,19 +183,19 @@ Partial Module SessionModule
         If FrontUtil.clsUtilData.POSHasCashOutFeature Then
             ' The base list is "4, 3". Format 6, shown for all sessions in one day or for end of
             ' day, appends 5 to give "4, 3, 5".
-            Dim cashTypeCode As String = CStr(4) & ", " & CStr(3) 'Everytime Have Cash Out Except By User
-            Select Case threeColumnFormatType
-                Case 6
+            Dim notIncludeCashOutType As String = "4, 3" 'Everytime Have Cash Out Except By User
+            Select Case sessionForm
+                Case SESSIONFORM_MELVILOR
                     Select Case displayType
                         Case SessionGlobal.DisplaySessionType.AllSessionInOneDay, SessionGlobal.DisplaySessionType.EndDay
-                            cashTypeCode &= ", " & CStr(5)
+                            notIncludeCashOutType &= ", 5"
                     End Select
             End Select
             ' Program property 74 defaults to 0. Only the value 99 passes True as the first flag.
-            If pRoMiSeProgramProperty.ProgramPropertyFunction.GetProgramPropertyValue(FrontUtil.clsUtilData.POSProgramPropertyList, 74, 0) = 99 Then
-                dtSessionCashOut = GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, True, False, cashTypeCode, False, _sessionFormat.NoDecimalDigitForCalculatePrice) 'WI20110916 Show Staff Name
+            If pRoMiSeProgramProperty.ProgramPropertyFunction.GetProgramPropertyValue(FrontUtil.clsUtilData.POSProgramPropertyList, 74, 0) = SESSIONFORM_NOTPRINTREPORT Then
+                dtSessionCashOut = GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, True, False, notIncludeCashOutType, False, _sessionFormat.NoDecimalDigitForCalculatePrice) 'WI20110916 Show Staff Name
             Else
-                dtSessionCashOut = GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, False, False, cashTypeCode, False, _sessionFormat.NoDecimalDigitForCalculatePrice) 'WI20120102 Auto Correct Staff And Change Staff In Other Payment Doesn't Update To Temp, So Don't Show Staff From Transaction Allways
+                dtSessionCashOut = GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, False, False, notIncludeCashOutType, False, _sessionFormat.NoDecimalDigitForCalculatePrice) 'WI20120102 Auto Correct Staff And Change Staff In Other Payment Doesn't Update To Temp, So Don't Show Staff From Transaction Allways
             End If
 
         End If
@@ -263,50 +263,50 @@ Partial Module SessionModule
             'WI20120104--End
 
             'N20111102
-            dtSessionDept = GetSaleDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID, in3ColumnCoAccountFormatMode, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName)
+            dtSessionDept = GetSaleDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus, groupBySaleMode, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName)
             'WI20120328 Add Sum Column To Count Void
-            dtSessionProduct = GetSaleProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID, in3ColumnCoAccountFormatMode, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
-            dtSessionProductFromGroup = GetSaleProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID, in3ColumnCoAccountFormatMode, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+            dtSessionProduct = GetSaleProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus, groupBySaleMode, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+            dtSessionProductFromGroup = GetSaleProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus, groupBySaleMode, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
 
-            dtSessionShop = GetSaleShopSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID)
+            dtSessionShop = GetSaleShopSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus)
 
-            dtSessionTransSummary = GetTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, False)
+            dtSessionTransSummary = GetTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, False)
 
-            dtSessionTransSummaryBySaleMode = GetTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, True)
+            dtSessionTransSummaryBySaleMode = GetTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, True)
 
-            dtSessionTotalPaymentBySaleMode = GetPayDetailSumaryBySaleMode(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, _sessionFormat.NoDecimalDigitForCalculatePrice)
+            dtSessionTotalPaymentBySaleMode = GetPayDetailSumaryBySaleMode(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, _sessionFormat.NoDecimalDigitForCalculatePrice)
 
-            dtSessionMaxMinReceiptNumber = GetTransactionMinMaxReceiptInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, FrontUtil.clsUtilData.POSMainProperty("FrontSystemType"), allPayTypeID)
+            dtSessionMaxMinReceiptNumber = GetTransactionMinMaxReceiptInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, FrontUtil.clsUtilData.POSMainProperty("FrontSystemType"), transStatus)
 
             'WI20110918--Start
-            dtSessionVoidTransaction = GetVoidTransactionDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, FrontUtil.clsUtilData.POSMainProperty("FrontSystemType"), payTypeIDForGetDisplaySale)
-            dtSessionVoidSalePrice = GetVoidOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, payTypeIDForGetDisplaySale)
+            dtSessionVoidTransaction = GetVoidTransactionDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, FrontUtil.clsUtilData.POSMainProperty("FrontSystemType"), voidTransStatus)
+            dtSessionVoidSalePrice = GetVoidOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, voidTransStatus)
             'WI20110918--End
 
             'WI20111006--Start
-            dtSessionDiscountDetail = GetDiscountDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID)
+            dtSessionDiscountDetail = GetDiscountDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus)
 
-            dtSessionDiscountByPromotion = GetDiscountSummaryByPromotion(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID, pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(ViewSessionDate), FrontUtil.clsUtilData.POSShopID, hasMax5Column)
+            dtSessionDiscountByPromotion = GetDiscountSummaryByPromotion(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus, pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(ViewSessionDate), FrontUtil.clsUtilData.POSShopID, listAllPromotion)
 
-            dtSessionPayType = GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, False, _sessionFormat.NoDecimalDigitForCalculatePrice)
+            dtSessionPayType = GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, False, _sessionFormat.NoDecimalDigitForCalculatePrice)
 
             If _sessionFormat.PrintPayByCashDetailByPaidStaff = True Then
-                dtSessionPayByCashDetailByPaidStaff = GetPayByCashDetailByPaidStaffInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, _sessionFormat.NoDecimalDigitForCalculatePrice)
+                dtSessionPayByCashDetailByPaidStaff = GetPayByCashDetailByPaidStaffInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, _sessionFormat.NoDecimalDigitForCalculatePrice)
             Else
                 dtSessionPayByCashDetailByPaidStaff = New DataTable()
             End If
 
-            dtSessionPayByCreditCardDetail = GetPayByCreditCardSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, _sessionFormat.NoDecimalDigitForCalculatePrice)
-            dtSessionAllPaymentNote = GetPaymentNoteDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, _sessionFormat.NoDecimalDigitForCalculatePrice)
+            dtSessionPayByCreditCardDetail = GetPayByCreditCardSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, _sessionFormat.NoDecimalDigitForCalculatePrice)
+            dtSessionAllPaymentNote = GetPaymentNoteDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, _sessionFormat.NoDecimalDigitForCalculatePrice)
 
             dtSessionPayByCM = GetPayByCreditMoneySummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, False, _sessionFormat.NoDecimalDigitForCalculatePrice)
 
 
             'W20111016 Add GetDepositTransactionSummaryInSession
-            dtSessionDepositTransaction = GetDepositTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, orderTransactionTypeID, False, _sessionFormat.NoDecimalDigitForCalculatePrice)
+            dtSessionDepositTransaction = GetDepositTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, depositStatus, False, _sessionFormat.NoDecimalDigitForCalculatePrice)
 
             If FrontUtil.clsUtilData.POSExchangeCurrncyFeature = True Then
-                dtSessionCurrencyExchange = GetCurrencyExchangeSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, _sessionFormat.NoDecimalDigitForCalculatePrice)
+                dtSessionCurrencyExchange = GetCurrencyExchangeSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, _sessionFormat.NoDecimalDigitForCalculatePrice)
             Else
                 dtSessionCurrencyExchange = New DataTable()
             End If
@@ -335,13 +335,13 @@ Partial Module SessionModule
                     Case Else
                         getByComputerID = computerID
                 End Select
-                dtSessionVoidOrderFromHistory = GetDeleteOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, True, allPayTypeID, payTypeIDForGetDisplaySale, getByComputerID, FrontUtil.clsUtilData.POSComputerID, displayProductGroupID, _sessionFormat.NoDecimalDigitForCalculatePrice) 'Summary
+                dtSessionVoidOrderFromHistory = GetDeleteOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, True, transStatus, voidTransStatus, getByComputerID, FrontUtil.clsUtilData.POSComputerID, productGroupIDNotIn, _sessionFormat.NoDecimalDigitForCalculatePrice) 'Summary
             Else
                 dtSessionVoidOrderFromHistory = New DataTable()
             End If
 
             If FrontUtil.clsUtilData.POSCloneTransactionType = POSTypeClass.CloneTransactionType.PrintDiffReceiptOnly Then
-                dtSessionCloneTransactionDetail = GetSessionTotalCloneAndDiffAmountReceipt(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, FrontUtil.clsUtilData.POSMainProperty("FrontSystemType"), allPayTypeID, _sessionFormat.NoDecimalDigitForCalculatePrice)
+                dtSessionCloneTransactionDetail = GetSessionTotalCloneAndDiffAmountReceipt(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, FrontUtil.clsUtilData.POSMainProperty("FrontSystemType"), transStatus, _sessionFormat.NoDecimalDigitForCalculatePrice)
             Else
                 dtSessionCloneTransactionDetail = New DataTable()
             End If
@@ -350,7 +350,7 @@ Partial Module SessionModule
             ' date from the first detail row. With no row, all four tables are emptied, including
             ' the cash-out rows fetched earlier.
             If dtSessionDetail.Rows.Count <> 0 Then
-                dtSummaryPreviousSession = GetPreviousSessionSaleDetail(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.dtOrderTransactionField, sessionID, computerID, FrontUtil.clsUtilData.POSShopID, pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtSessionDetail.Rows(0).Item("SessionDate")), FrontUtil.clsUtilData.POSHasThaiSmartPurse, displayProductGroupID, strDisplayPayTypeID, _sessionFormat.NoDecimalDigitForCalculatePrice)
+                dtSummaryPreviousSession = GetPreviousSessionSaleDetail(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.dtOrderTransactionField, sessionID, computerID, FrontUtil.clsUtilData.POSShopID, pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtSessionDetail.Rows(0).Item("SessionDate")), FrontUtil.clsUtilData.POSHasThaiSmartPurse, productGroupIDNotIn, payTypeIDNotIn, _sessionFormat.NoDecimalDigitForCalculatePrice)
                 dtCurrentCustomerInSession = GetTotalCurrentCustomer(clsVariable.POSDBUtil, clsVariable.POSConn, dtSessionDetail.Rows(0).Item("SessionDate"), FrontUtil.clsUtilData.POSShopID)
                 If FrontUtil.clsUtilData.POSHasCashOutFeature Then
                     dtPreviousSessionCashOut = GetPreviousCashInOutSummary(clsVariable.POSDBUtil, clsVariable.POSConn, sessionID, computerID, FrontUtil.clsUtilData.POSShopID, pRoMiSeUtil.pRoMiSeUtil.FormatDateForMySQL(dtSessionDetail.Rows(0).Item("SessionDate")), _sessionFormat.NoDecimalDigitForCalculatePrice)
@@ -378,12 +378,12 @@ Partial Module SessionModule
             ' or any other view, leaves the empty table set just above.
             If FrontUtil.clsUtilData.POSShopProperty("HasBankAccountFeature") <> 0 Then
                 Select Case FrontUtil.clsUtilData.POSShopProperty("HasBankAccountFeature")
-                    Case 1
+                    Case BANKACCOUNT_BYSESSION
                         Select Case displayType
                             Case SessionGlobal.DisplaySessionType.CompleteSession, SessionGlobal.DisplaySessionType.CloseSession, SessionGlobal.DisplaySessionType.AllSessionInOneDay
                                 dtSessionBankAccountInfo = GetSessionBankAccountDetailFromSessionDetailTemp(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID)
                         End Select
-                    Case 2
+                    Case BANKACCOUNT_BYENDDAY
                         Select Case displayType
                             Case SessionGlobal.DisplaySessionType.AllSessionInOneDay, SessionGlobal.DisplaySessionType.EndDay
                                 dtSessionBankAccountInfo = GetSessionBankAccountDetailFromSessionDetailTemp(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID)
@@ -417,12 +417,12 @@ Partial Module SessionModule
                 dtSessionStockOnlyProductFromGroup = New DataTable()
 
                 If dtSessionStockOnlySummary.Rows.Count <> 0 Then 'Show Dept
-                    If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") = 1 Then 'Print With Dept
+                    If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYBYDEFAULTSETTING Then 'Print With Dept
                         'N20111102
-                        dtSessionStockOnlyDept = GetSaleDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, payTypeIDForGetDisplayStockOnly, transactionTypeID, 1, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName)
+                        dtSessionStockOnlyDept = GetSaleDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, stockOnlyTransStatus, orderStatus, GROUPSUMMARYSESSION_FOROTHERRECEIPT, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName)
                         'WI20120328 Add Sum Column To Count Void
-                        dtSessionStockOnlyProduct = GetSaleProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, payTypeIDForGetDisplayStockOnly, transactionTypeID, 1, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
-                        dtSessionStockOnlyProductFromGroup = GetSaleProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, payTypeIDForGetDisplayStockOnly, transactionTypeID, 1, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+                        dtSessionStockOnlyProduct = GetSaleProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, stockOnlyTransStatus, orderStatus, GROUPSUMMARYSESSION_FOROTHERRECEIPT, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+                        dtSessionStockOnlyProductFromGroup = GetSaleProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, stockOnlyTransStatus, orderStatus, GROUPSUMMARYSESSION_FOROTHERRECEIPT, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
                     End If
                 End If
             Else
@@ -439,11 +439,11 @@ Partial Module SessionModule
                 dtSessionRedeemProduct = New DataTable() 'W20110216
                 dtSessionRedeemProductFromGroup = New DataTable()
                 If dtSessionRedeemSummary.Rows.Count <> 0 Then 'Show Dept
-                    If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") = 1 Then 'Print With Dept 'WI20101115
+                    If FrontUtil.clsUtilData.POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYBYDEFAULTSETTING Then 'Print With Dept 'WI20101115
                         'N20111102
-                        dtSessionRedeemDept = GetRedeemDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName)
-                        dtSessionRedeemProduct = GetRedeemProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
-                        dtSessionRedeemProductFromGroup = GetRedeemProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+                        dtSessionRedeemDept = GetRedeemDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName)
+                        dtSessionRedeemProduct = GetRedeemProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductDeptName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
+                        dtSessionRedeemProductFromGroup = GetRedeemProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, FrontUtil.clsUtilData.GetCurrentLangIDForProductGroupName, FrontUtil.clsUtilData.GetCurrentLangIDForProductName)
                     End If
                 End If
             Else
@@ -456,11 +456,11 @@ Partial Module SessionModule
             dtTelralixCustomStockOnlySummary = New DataTable()
             ' Only format 2 builds the mapping summary. Its stock-only table, reset just above, is
             ' filled only when the stock-only summary has rows.
-            Select Case threeColumnFormatType
-                Case 2
-                    dtTelralixCustomSummary = GetSaleSummaryInSessionFromMappingSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID, False)
+            Select Case sessionForm
+                Case SESSIONFORM_TELRALIX
+                    dtTelralixCustomSummary = GetSaleSummaryInSessionFromMappingSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus, False)
                     If dtSessionStockOnlySummary.Rows.Count > 0 Then
-                        dtTelralixCustomStockOnlySummary = GetSaleSummaryInSessionFromMappingSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, transactionTypeID, True)
+                        dtTelralixCustomStockOnlySummary = GetSaleSummaryInSessionFromMappingSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus, orderStatus, True)
                     End If
                 Case Else
                     dtTelralixCustomSummary = New DataTable()
@@ -468,10 +468,10 @@ Partial Module SessionModule
             'WI20110502--End
 
             'N20111102
-            dtSessionOtherIncome = GetOtherIncomeInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.dtOtherIncomeField, FrontUtil.clsUtilData.POSComputerID, allPayTypeID, False, _sessionFormat.NoDecimalDigitForCalculatePrice)
+            dtSessionOtherIncome = GetOtherIncomeInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.dtOtherIncomeField, FrontUtil.clsUtilData.POSComputerID, transStatus, False, _sessionFormat.NoDecimalDigitForCalculatePrice)
 
             If _sessionFormat.PrintQuestionDataInSession = True Then
-                dtSessionQuestionDetail = GetQuestionDefineDataInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, allPayTypeID)
+                dtSessionQuestionDetail = GetQuestionDefineDataInSession(clsVariable.POSDBUtil, clsVariable.POSConn, FrontUtil.clsUtilData.POSComputerID, transStatus)
             Else
                 dtSessionQuestionDetail = New DataTable()
             End If
@@ -505,7 +505,7 @@ Partial Module SessionModule
 
         ' This runs after both branches, including the all-empty one. It receives the same pay
         ' type and order type lists used for the queries above.
-        SetAndGetTotalCashInDrawerDetail(clsVariable, displayType, threeColumnFormatType, allPayTypeID, orderTransactionTypeID)
+        SetAndGetTotalCashInDrawerDetail(clsVariable, displayType, sessionForm, transStatus, depositStatus)
 
         ' This drop comes after every query in this routine and after the cash-in-drawer step. Any
         ' new query must be placed above it.

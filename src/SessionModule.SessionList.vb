@@ -21,7 +21,7 @@ Partial Module SessionModule
         ' _printSessionList is replaced, so this method does not touch the list for those forms.
         Dim currentSessionFormType As Integer = SessionFormForDisplay(clsVariable, displayType)
         Select Case currentSessionFormType
-            Case 3, 4
+            Case SESSIONFORM_SYSARIA, SESSIONFORM_OISHIBUFFET
                 Call SessionSysariaModule.PrepareSessionListForThisSessionSysariaForm(clsVariable, sessionDate, currentSessionFormType, viewByStaff, sessionStaff, viewAccountType, displayType)
                 Exit Sub
 
@@ -35,10 +35,10 @@ Partial Module SessionModule
         End If
 
         Dim lineText, lineText2, lineText3 As String
-        Dim blnNeedToPrintVAT As Boolean
-        Dim dclTotalReceipt, dclTotalReceiptVAT, dclTotalSpecialDisc, dclTotalSpecialDiscVAT, dclTotalPricePerShop, dclTotalPayPrice, dclTotalSpecialDiscOther As Decimal
-        Dim dclManualRounded, dclTotalManualRounded, dclServiceCharge, dclServiceChargeVAT, dclExcludeVAT, dclTotalExcludeVat, dclTaxServiceChargeVAT As Decimal
-        Dim dclTotalIncome, dclTotalIncomeVAT, dclTotalCashOut, dclTotalCashInOut, dclTotalTSCPurse, dclTotalTSCEcoupon As Decimal
+        Dim blnNeedToPrintCurrentCustomer As Boolean
+        Dim dclTotalReceipt, dclTotalReceiptVAT, dclTotalSpecialDisc, dclTempAmount, dclTotalPricePerShop, dclTotalPayPrice, dclTotalSpecialDiscOther As Decimal
+        Dim dclManualRounded, dclTotalManualRounded, dclServiceCharge, dclServiceChargeVAT, dclExcludeVAT, dclTotalExcludeVat, dclExemptVAT As Decimal
+        Dim dclTotalIncome, dclTotalIncomeVAT, dclTotalCashInOut, dclTotalTSCPurse, dclTotalTSCEcoupon As Decimal
         Dim dclTotalCashAmount, dclTotalTranferAmount As Decimal
         Dim blnDisplayAllowance As Boolean
         Dim intShopID, intSaleMode As Integer
@@ -52,7 +52,7 @@ Partial Module SessionModule
         ' Form type 9 takes the cash-amount-only report for every display type and returns before
         ' any header is inserted here.
         Select Case currentSessionFormType
-            Case 9
+            Case SESSIONFORM_CASHDETAILONLY
                 Select Case displayType
                     Case SessionGlobal.DisplaySessionType.CurrentSession, SessionGlobal.DisplaySessionType.CloseSession
                         Call PrepareSessionListForThisSessionForCashAmountOnly(clsVariable, sessionDate, viewByStaff, sessionStaff, viewAccountType, displayType, saleStockOnlyType)
@@ -65,7 +65,7 @@ Partial Module SessionModule
 
         Dim i, j As Short
         Dim IntPercentOtherDisc, intNextIndex, intMod, intType As Integer
-        Dim dclTotalAmount, dclTotalCashDrawerDetail, dclTotalPayCash, dclSubTotalPayCash, dclTotalCashInCashOut, dclTotalCash As Decimal
+        Dim dclTotalAmount, dclTotalCashDrawerDetail, dclTotalPayCash, dclSubTotalPayCash, dclTotalDepositCash, dclTotalCash As Decimal
         Dim dclTotalPTTVoidQRPayment As Decimal
 
         ' The header is inserted only after the early exits above, so the delegated reports do not
@@ -190,7 +190,7 @@ Partial Module SessionModule
             InsertSessionOtherProductDetail(clsVariable, dclTotalReceipt)
         End If
 
-        If currentSessionFormType = 2 Then
+        If currentSessionFormType = SESSIONFORM_TELRALIX Then
             Call InsertSessionSummaryGroupForTelralix(clsVariable)
         End If
 
@@ -280,41 +280,41 @@ Partial Module SessionModule
             End If
         End If
 
-        ' dclTotalSpecialDiscVAT is reused as a scratch accumulator for the "other" discounts. The
+        ' dclTempAmount is reused as a scratch accumulator for the "other" discounts. The
         ' plain assignment restarts it, and a zero or negative value sets it to 0. If
         ' OtherPercentDiscount is DBNull, it keeps its current value, which is still zero at this
         ' point.
         If Not IsDBNull(SessionGlobal.dtSessionDiscountDetail.Rows(0)("OtherPercentDiscount")) Then
             If SessionGlobal.dtSessionDiscountDetail.Rows(0)("OtherPercentDiscount") > 0 Then
-                dclTotalSpecialDiscVAT = SessionGlobal.dtSessionDiscountDetail.Rows(0)("OtherPercentDiscount")
+                dclTempAmount = SessionGlobal.dtSessionDiscountDetail.Rows(0)("OtherPercentDiscount")
             Else
-                dclTotalSpecialDiscVAT = 0
+                dclTempAmount = 0
             End If
 
         End If
         If Not IsDBNull(SessionGlobal.dtSessionDiscountDetail.Rows(0)("EachProductOtherDiscount")) Then
             If SessionGlobal.dtSessionDiscountDetail.Rows(0)("EachProductOtherDiscount") > 0 Then
-                dclTotalSpecialDiscVAT += SessionGlobal.dtSessionDiscountDetail.Rows(0)("EachProductOtherDiscount") 'on 12/8/2009
+                dclTempAmount += SessionGlobal.dtSessionDiscountDetail.Rows(0)("EachProductOtherDiscount") 'on 12/8/2009
             End If
         End If
         'on 8/15/2012
         If Not IsDBNull(SessionGlobal.dtSessionTransSummary.Rows(0)("OtherAmountDiscount")) Then
             If SessionGlobal.dtSessionTransSummary.Rows(0)("OtherAmountDiscount") > 0 Then
-                dclTotalSpecialDiscVAT += SessionGlobal.dtSessionTransSummary.Rows(0)("OtherAmountDiscount")
+                dclTempAmount += SessionGlobal.dtSessionTransSummary.Rows(0)("OtherAmountDiscount")
             End If
         End If
         'on 8/15/2012
-        If dclTotalSpecialDiscVAT > 0 Then
+        If dclTempAmount > 0 Then
             ' The combined other discounts reduce the receipt total only when their sum is
             ' positive.
-            dclTotalReceipt += -dclTotalSpecialDiscVAT
+            dclTotalReceipt += -dclTempAmount
         End If
 
         ' The five named discounts and the other discounts together make the printed Discount
         ' figure, and each was already subtracted from dclTotalReceipt. For example, promotion 10
         ' + voucher 5 + other percent 3 + each-product 2 gives Discount 20 and lowers the receipt
         ' total by 20.
-        dclTotalSpecialDisc += dclTotalSpecialDiscVAT
+        dclTotalSpecialDisc += dclTempAmount
 
         If SessionGlobal._sessionFormat.SkipPrintPaymentAndSummaryType <> SessionFormat_Data.SkipPrintPaymentType.NotPrintPaymentDetailAndShopSummary Then
             lineText = POSLanguageFunction.GetLanguageText(27, 149, "Discount") ' Discount
@@ -454,16 +454,16 @@ Partial Module SessionModule
             ' DBNull is replaced with 0 in the shared row so the assignment below does not fail.
             SessionGlobal.dtSessionTransSummary.Rows(0)("TransactionExemptVAT") = 0
         End If
-        dclTaxServiceChargeVAT = SessionGlobal.dtSessionTransSummary.Rows(0)("TransactionExemptVAT")
-        If dclTaxServiceChargeVAT <> 0 Then
+        dclExemptVAT = SessionGlobal.dtSessionTransSummary.Rows(0)("TransactionExemptVAT")
+        If dclExemptVAT <> 0 Then
             If SessionGlobal._sessionFormat.SkipPrintPaymentAndSummaryType <> SessionFormat_Data.SkipPrintPaymentType.NotPrintPaymentDetailAndShopSummary Then
                 lineText = POSLanguageFunction.GetLanguageText(27, 152, "Exempt VAT") 'Exempt VAT
                 ' Exempt VAT is printed as a negative figure and subtracted from the total, so a
                 ' stored 50 shows as -50 and lowers Total Sale by 50.
-                lineText2 = Format(dclTaxServiceChargeVAT * -1, clsUtilData.StringFormat_Price)
+                lineText2 = Format(dclExemptVAT * -1, clsUtilData.StringFormat_Price)
                 Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
             End If
-            dclTotalReceipt -= dclTaxServiceChargeVAT
+            dclTotalReceipt -= dclExemptVAT
         End If
 
         '''*/ Add Last blank line
@@ -502,9 +502,9 @@ Partial Module SessionModule
             End If
             ' Sale Before VAT is VATable minus VAT. For example, TransactionVATable 107 with
             ' TransactionVAT 7 prints 100.
-            dclTotalSpecialDiscVAT = SessionGlobal.dtSessionTransSummary.Rows(0)("TransactionVATable") - SessionGlobal.dtSessionTransSummary.Rows(0)("TransactionVAT")
+            dclTempAmount = SessionGlobal.dtSessionTransSummary.Rows(0)("TransactionVATable") - SessionGlobal.dtSessionTransSummary.Rows(0)("TransactionVAT")
             lineText = POSLanguageFunction.GetLanguageText(27, 30, "Sale Before VAT") 'Sale Before VAT
-            lineText2 = Format(dclTotalSpecialDiscVAT, clsUtilData.StringFormat_Price)
+            lineText2 = Format(dclTempAmount, clsUtilData.StringFormat_Price)
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
             lineText = POSLanguageFunction.GetLanguageText(27, 31, "Total VAT") 'Total VAT
             lineText2 = Format(SessionGlobal.dtSessionTransSummary.Rows(0)("TransactionVAT"), clsUtilData.StringFormat_Price)
@@ -512,36 +512,36 @@ Partial Module SessionModule
         End If
 
         ' Deposit receipts and credit-money receipts are each printed only when their sum is
-        ' non-zero. dclTotalSpecialDiscVAT is reused as scratch for both.
-        dclTotalSpecialDiscVAT = 0
+        ' non-zero. dclTempAmount is reused as scratch for both.
+        dclTempAmount = 0
         For i = 0 To SessionGlobal.dtSessionDepositTransaction.Rows.Count - 1
-            dclTotalSpecialDiscVAT += SessionGlobal.dtSessionDepositTransaction.Rows(i)("TotalPayPrice")
+            dclTempAmount += SessionGlobal.dtSessionDepositTransaction.Rows(i)("TotalPayPrice")
         Next
-        If dclTotalSpecialDiscVAT <> 0 Then
+        If dclTempAmount <> 0 Then
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine)
             lineText = POSLanguageFunction.GetLanguageText(27, 32, "รับเงินจากการมัดจำ") 'รับเงินจากการมัดจำ
-            lineText2 = Format(dclTotalSpecialDiscVAT, clsUtilData.StringFormat_Price)
+            lineText2 = Format(dclTempAmount, clsUtilData.StringFormat_Price)
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
         End If
 
-        dclTotalSpecialDiscVAT = 0
+        dclTempAmount = 0
         For i = 0 To SessionGlobal.dtSessionPayByCM.Rows.Count - 1
-            dclTotalSpecialDiscVAT += SessionGlobal.dtSessionPayByCM.Rows(i)("TotalPayPrice")
+            dclTempAmount += SessionGlobal.dtSessionPayByCM.Rows(i)("TotalPayPrice")
         Next
-        If dclTotalSpecialDiscVAT <> 0 Then
+        If dclTempAmount <> 0 Then
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine)
             lineText = POSLanguageFunction.GetLanguageText(27, 33, "รับเงินจากการจ่ายเงินที่ค้างชำระ") 'รับเงินจากการจ่ายเงินที่ค้างชำระ
-            lineText2 = Format(dclTotalSpecialDiscVAT, clsUtilData.StringFormat_Price)
+            lineText2 = Format(dclTempAmount, clsUtilData.StringFormat_Price)
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
         End If
 
         '''*/ Check if Cash out Have Zero Amount
-        dclTotalCashOut = 0
-        dclTotalCashInCashOut = 0
+        dclTotalCashInOut = 0
+        dclTotalDepositCash = 0
         ' Both accumulators start at zero here, and each earlier shift's amounts are later added
         ' to whatever this call leaves in them.
         If clsUtilData.POSHasCashOutFeature = True Then
-            Call InsertCashInOutInSession(clsVariable, SessionGlobal.dtSessionCashOut, dclTotalCashOut, dclTotalCashInCashOut)
+            Call InsertCashInOutInSession(clsVariable, SessionGlobal.dtSessionCashOut, dclTotalCashInOut, dclTotalDepositCash)
         End If
 
         Call InsertDiscountByPromotionInList(clsVariable, currentSessionFormType)
@@ -616,35 +616,35 @@ Partial Module SessionModule
 
         dclTotalTSCPurse = 0
         dclTotalTSCEcoupon = 0
-        dclTotalSpecialDiscVAT = 0
+        dclTempAmount = 0
         For i = 0 To SessionGlobal.dtTSCIssuePurse.Rows.Count - 1
             ' Rows with IsPurse 1 count as Purse and IsPurse 0 as E-Coupon. Rows with any other
             ' IsPurse value are in neither total. And evaluates both sides, so IsPurse is read
             ' even when the amount is DBNull.
             If Not IsDBNull(SessionGlobal.dtTSCIssuePurse.Rows(i)("TSCPurseAmount")) And SessionGlobal.dtTSCIssuePurse.Rows(i)("IsPurse") = 1 Then
-                dclTotalSpecialDiscVAT += SessionGlobal.dtTSCIssuePurse.Rows(i)("TSCPurseAmount")
+                dclTempAmount += SessionGlobal.dtTSCIssuePurse.Rows(i)("TSCPurseAmount")
             End If
         Next
-        If dclTotalSpecialDiscVAT <> 0 Then
+        If dclTempAmount <> 0 Then
             lineText = POSLanguageFunction.GetLanguageText(27, 40, "รับด้วย Purse") 'รับด้วย Purse
-            lineText2 = Format(dclTotalSpecialDiscVAT, clsUtilData.StringFormat_Price)
+            lineText2 = Format(dclTempAmount, clsUtilData.StringFormat_Price)
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
             ' The Purse and E-Coupon totals start with this shift's amounts. Earlier shifts are
             ' added during the sale-map loop for the day totals.
-            dclTotalTSCPurse += dclTotalSpecialDiscVAT
+            dclTotalTSCPurse += dclTempAmount
         End If
 
-        dclTotalSpecialDiscVAT = 0
+        dclTempAmount = 0
         For i = 0 To SessionGlobal.dtTSCIssuePurse.Rows.Count - 1
             If Not IsDBNull(SessionGlobal.dtTSCIssuePurse.Rows(i)("TSCPurseAmount")) And SessionGlobal.dtTSCIssuePurse.Rows(i)("IsPurse") = 0 Then
-                dclTotalSpecialDiscVAT += SessionGlobal.dtTSCIssuePurse.Rows(i)("TSCPurseAmount")
+                dclTempAmount += SessionGlobal.dtTSCIssuePurse.Rows(i)("TSCPurseAmount")
             End If
         Next
-        If dclTotalSpecialDiscVAT <> 0 Then
+        If dclTempAmount <> 0 Then
             lineText = POSLanguageFunction.GetLanguageText(27, 41, "รับด้วย E-Coupon") 'รับด้วย E-Coupon
-            lineText2 = Format(dclTotalSpecialDiscVAT, clsUtilData.StringFormat_Price)
+            lineText2 = Format(dclTempAmount, clsUtilData.StringFormat_Price)
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
-            dclTotalTSCEcoupon += dclTotalSpecialDiscVAT
+            dclTotalTSCEcoupon += dclTempAmount
         End If
 
         ' Credit-money payment details appear only when payment details are printed.
@@ -670,7 +670,7 @@ Partial Module SessionModule
         ' For form type 7 the stock-only summary comes before the drawer section. For every other
         ' form type it is printed after the void details. The two conditions are exclusive, so it
         ' prints at most once.
-        If SessionGlobal.dtStockOnlyDetail.Rows.Count <> 0 And currentSessionFormType = 7 Then
+        If SessionGlobal.dtStockOnlyDetail.Rows.Count <> 0 And currentSessionFormType = SESSIONFORM_MELDEMEX Then
             Call InsertSessionStockOnlySummary(clsVariable, aryTempSummarySaleMode)
         End If
 
@@ -842,7 +842,7 @@ Partial Module SessionModule
         '''*/ Insert void Transaction Detail and void Order History Detail
         Call InsertVoidTransactionDetailAndVoidOrderHistory(clsVariable)
 
-        If SessionGlobal.dtStockOnlyDetail.Rows.Count <> 0 And currentSessionFormType <> 7 Then
+        If SessionGlobal.dtStockOnlyDetail.Rows.Count <> 0 And currentSessionFormType <> SESSIONFORM_MELDEMEX Then
             Call InsertSessionStockOnlySummary(clsVariable, aryTempSummarySaleMode)
         End If
 
@@ -859,7 +859,7 @@ Partial Module SessionModule
 
                         ' When PrintStockOnlyInSession is 2, a redemption prints as one product
                         ' line. Otherwise it is expanded by department and group.
-                        If clsUtilData.POSShopProperty("PrintStockOnlyInSession") = 2 Then
+                        If clsUtilData.POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYALLPRODUCT Then
 
                             lineText = SessionGlobal.dtSessionRedeemSummary.Rows(j)("ProductName")
                             lineText2 = ""
@@ -914,8 +914,8 @@ Partial Module SessionModule
                 End If
                 ' An earlier shift's sales figure is SalePrice plus AdditionalPrice, matching the
                 ' caption 64 line.
-                dclTotalSpecialDiscVAT = SessionGlobal.dtSummaryPreviousSession.Rows(i)("SalePrice") + SessionGlobal.dtSummaryPreviousSession.Rows(i)("AdditionalPrice")
-                dclTotalReceipt += dclTotalSpecialDiscVAT
+                dclTempAmount = SessionGlobal.dtSummaryPreviousSession.Rows(i)("SalePrice") + SessionGlobal.dtSummaryPreviousSession.Rows(i)("AdditionalPrice")
+                dclTotalReceipt += dclTempAmount
                 dclTotalPricePerShop += SessionGlobal.dtSummaryPreviousSession.Rows(i)("PaymentPrice")
                 If Not IsDBNull(SessionGlobal.dtSummaryPreviousSession.Rows(i)("CloseSessionDateTime")) Then
                     lineText = POSLanguageFunction.GetLanguageText(27, 61, "กะระหว่าง") & " " & FormatDateTimeForDisplay(SessionGlobal.dtSummaryPreviousSession.Rows(i)("OpenSessionDateTime"), clsUtilData.StringFormat_Time, clsUtilData.CurrentCultureString) & " " & POSLanguageFunction.GetLanguageText(27, 62, "ถึง") & " " & FormatDateTimeForDisplay(SessionGlobal.dtSummaryPreviousSession.Rows(i)("CloseSessionDateTime"), clsUtilData.StringFormat_Time, clsUtilData.CurrentCultureString)
@@ -924,7 +924,7 @@ Partial Module SessionModule
                 End If
                 Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, lineText)
                 lineText = POSLanguageFunction.GetLanguageText(27, 64, "ยอดขายรวมกับเงินเริ่มต้น") 'ยอดขายรวมกับเงินเริ่มต้น
-                lineText2 = Format(dclTotalSpecialDiscVAT, clsUtilData.StringFormat_Price)
+                lineText2 = Format(dclTempAmount, clsUtilData.StringFormat_Price)
                 Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
 
                 '''*/ Print ThaiSmartCard Total Amount
@@ -967,10 +967,10 @@ Partial Module SessionModule
                         dclTotalCashAmount += drWork(j)("TotalCashInOut")
                     Next
                     If dclTotalCashAmount <> 0 Then
-                        ' dclTotalCashInCashOut collects the Deposit Cash amounts for the day
-                        ' total under caption 158. dclTotalCashOut collects the Cash In/Out
+                        ' dclTotalDepositCash collects the Deposit Cash amounts for the day
+                        ' total under caption 158. dclTotalCashInOut collects the Cash In/Out
                         ' amounts for caption 73.
-                        dclTotalCashInCashOut += dclTotalCashAmount
+                        dclTotalDepositCash += dclTotalCashAmount
                         lineText = POSLanguageFunction.GetLanguageText(27, 156, "Deposit Cash") 'Deposit Cash
                         lineText2 = Format(dclTotalCashAmount, clsUtilData.StringFormat_Price)
                         Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
@@ -985,7 +985,7 @@ Partial Module SessionModule
                         dclTotalCashAmount += drWork(j)("TotalCashInOut")
                     Next
                     If dclTotalCashAmount <> 0 Then
-                        dclTotalCashOut += dclTotalCashAmount
+                        dclTotalCashInOut += dclTotalCashAmount
                         lineText = POSLanguageFunction.GetLanguageText(27, 67, "Cash In/Out") 'Cash In/Out
                         lineText2 = Format(dclTotalCashAmount, clsUtilData.StringFormat_Price)
                         Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2)
@@ -1028,14 +1028,14 @@ Partial Module SessionModule
                     End If
 
                     If clsUtilData.POSHasCashOutFeature = True Then
-                        If dclTotalCashInCashOut <> 0 Then
+                        If dclTotalDepositCash <> 0 Then
                             lineText = POSLanguageFunction.GetLanguageText(27, 158, "Deposit Cash ทั้งหมดของวันนี้") 'Deposit Cash ทั้งหมดของวันนี้
-                            lineText2 = Format(dclTotalCashInCashOut, clsUtilData.StringFormat_Price)
+                            lineText2 = Format(dclTotalDepositCash, clsUtilData.StringFormat_Price)
                             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2, , , True)
                         End If
-                        If dclTotalCashOut <> 0 Then
+                        If dclTotalCashInOut <> 0 Then
                             lineText = POSLanguageFunction.GetLanguageText(27, 73, "Cash In/Out ทั้งหมดของวันนี้") 'Cash In/Out ทั้งหมดของวันนี้
-                            lineText2 = Format(dclTotalCashOut, clsUtilData.StringFormat_Price)
+                            lineText2 = Format(dclTotalCashInOut, clsUtilData.StringFormat_Price)
                             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, lineText, lineText2, , , True)
                         End If
                     End If
@@ -1043,21 +1043,21 @@ Partial Module SessionModule
             Next
         End If
 
-        blnNeedToPrintVAT = False
-        ' blnNeedToPrintVAT governs the customers-still-in-service block. It is set only for the
+        blnNeedToPrintCurrentCustomer = False
+        ' blnNeedToPrintCurrentCustomer governs the customers-still-in-service block. It is set only for the
         ' current shift, or for a whole-day view whose first session date equals POSCurrentDate.
         If SessionGlobal.dtSessionDetail.Rows.Count <> 0 Then
             Select Case displayType
                 Case SessionGlobal.DisplaySessionType.CurrentSession
-                    blnNeedToPrintVAT = True
+                    blnNeedToPrintCurrentCustomer = True
                 Case SessionGlobal.DisplaySessionType.AllSessionInOneDay
                     If clsUtilData.POSCurrentDate = SessionGlobal.dtSessionDetail.Rows(0)("SessionDate") Then
-                        blnNeedToPrintVAT = True
+                        blnNeedToPrintCurrentCustomer = True
                     End If
             End Select
         End If
 
-        If blnNeedToPrintVAT = True Then
+        If blnNeedToPrintCurrentCustomer = True Then
             Call InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine)
             lineText = POSLanguageFunction.GetLanguageText(27, 74, "จำนวนลูกค้าที่ยังใช้บริการอยู่") 'จำนวนลูกค้าที่ยังใช้บริการอยู่
             ' A DBNull count prints "-" instead of a number. The same holds for the table count

@@ -30,7 +30,7 @@ Partial Module SessionModule
         Dim subPrice As Decimal
         Dim subAmount As Integer
 
-        Dim grandPrice As Decimal
+        Dim totalDiffPrice As Decimal
 
         '-----Start Insert Void Order History-----
         If _sessionFormat.PrintVoidOrderDetail = True Then
@@ -137,16 +137,16 @@ Partial Module SessionModule
         If clsUtilData.POSCloneTransactionType = POSTypeClass.CloneTransactionType.editBill And _
             dtSessionCloneTransactionDetail.Rows.Count <> 0 Then
 
-            ' subPrice here is the total paid on the edited bills, while grandPrice collects
+            ' subPrice here is the total paid on the edited bills, while totalDiffPrice collects
             ' the price difference.
             subAmount = dtSessionCloneTransactionDetail.Rows.Count
-            grandPrice = 0 : subPrice = 0
+            totalDiffPrice = 0 : subPrice = 0
             For i = 0 To dtSessionCloneTransactionDetail.Rows.Count - 1
                 subPrice += dtSessionCloneTransactionDetail.Rows(i).Item("CloneTotalPayPrice")
                 ' The difference is original minus edited price per bill; an original of 500
                 ' edited to 450 adds 50, and an edit that raises the price adds a negative
                 ' amount.
-                grandPrice += (dtSessionCloneTransactionDetail.Rows(i).Item("OriginalPayPrice") - _
+                totalDiffPrice += (dtSessionCloneTransactionDetail.Rows(i).Item("OriginalPayPrice") - _
                     dtSessionCloneTransactionDetail.Rows(i).Item("CloneTotalPayPrice"))
             Next
 
@@ -170,7 +170,7 @@ Partial Module SessionModule
 
                 PrintText = "Diff Amount"
                 PrintAmount = ""
-                PrintValue = Format(grandPrice, clsUtilData.StringFormat_Price)
+                PrintValue = Format(totalDiffPrice, clsUtilData.StringFormat_Price)
                 InsertDataIntoPrintSessionList(_printSessionList, _
                                                PrintSession_Data.SessionLineType.LineType_PrintLeftRight, _
                                                PrintText, PrintValue, "", , True)
@@ -209,7 +209,7 @@ Partial Module SessionModule
         If dtSummarySessionOther.Rows.Count > 0 Then
             Dim i, currentSaleMode As Integer, subAmount As Decimal, PrintCondition As Boolean
             Dim PrintText, PrintValue, PrintAmount As String
-            Dim displayDiscount, subNetPrice As Decimal
+            Dim displayDiscount, subTotalSalePrice As Decimal
 
             PrintText = POSLanguageFunction.GetLanguageText(27, 9, "สรุปยอดขายของอื่น ๆ (นอกรายการ)")
             '-----Title-----
@@ -250,7 +250,7 @@ Partial Module SessionModule
                 ' Must differ from every real SaleMode so the first row opens a new group and
                 ' prints its title.
                 currentSaleMode = -100
-                subAmount = 0 : displayDiscount = 0 : subNetPrice = 0
+                subAmount = 0 : displayDiscount = 0 : subTotalSalePrice = 0
                 PrintCondition = False
 
                 ' The loop runs one step past the last row on purpose: at i = Rows.Count the
@@ -280,10 +280,10 @@ Partial Module SessionModule
 
                         PrintText = POSLanguageFunction.GetLanguageText(27, 86, "Total : ")
                         PrintAmount = Format(subAmount, clsUtilData.StringFormat_Amount)
-                        ' subNetPrice minus displayDiscount equals the group's sum of
+                        ' subTotalSalePrice minus displayDiscount equals the group's sum of
                         ' SalePrice, since each row adds TotalSalePrice to one and
                         ' TotalSalePrice - SalePrice to the other.
-                        PrintValue = Format(subNetPrice - displayDiscount, clsUtilData.StringFormat_Price)
+                        PrintValue = Format(subTotalSalePrice - displayDiscount, clsUtilData.StringFormat_Price)
                         InsertDataIntoPrintSessionList(_printSessionList, _
                                                        PrintSession_Data.SessionLineType.LineType_Print3Column, _
                                                        PrintText, PrintValue, PrintAmount)
@@ -292,9 +292,9 @@ Partial Module SessionModule
                         ' Total, which works out to the sum of SalePrice. For example,
                         ' TotalSalePrice 120 and SalePrice 100 print Discount 20 and Total 100
                         ' but add 120 here. The summary branch adds the same amount.
-                        grandSummaryPrice += subNetPrice
+                        grandSummaryPrice += subTotalSalePrice
                         ' Reset so the next group starts from zero.
-                        displayDiscount = 0 : subNetPrice = 0 : subAmount = 0
+                        displayDiscount = 0 : subTotalSalePrice = 0 : subAmount = 0
                     End If
 
                     If i = dtSummarySessionOther.Rows.Count Then Exit For
@@ -305,7 +305,7 @@ Partial Module SessionModule
                         InsertDataIntoPrintSessionList(_printSessionList, _
                                                       PrintSession_Data.SessionLineType.LineType_PrintLeft, _
                                                       PrintText, "", "", , True)
-                        displayDiscount = 0 : subNetPrice = 0 : subAmount = 0
+                        displayDiscount = 0 : subTotalSalePrice = 0 : subAmount = 0
                         currentSaleMode = CType(dtSummarySessionOther.Rows(i).Item("SaleMode"), Integer)
                     End If
 
@@ -325,7 +325,7 @@ Partial Module SessionModule
 
                     displayDiscount += (dtSummarySessionOther.Rows(i).Item("TotalSalePrice") - _
                                             dtSummarySessionOther.Rows(i).Item("SalePrice"))
-                    subNetPrice += dtSummarySessionOther.Rows(i).Item("TotalSalePrice")
+                    subTotalSalePrice += dtSummarySessionOther.Rows(i).Item("TotalSalePrice")
                     subAmount += dtSummarySessionOther.Rows(i).Item("TotalAmount")
                 Next
             End If
