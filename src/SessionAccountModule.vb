@@ -37,8 +37,8 @@ Module SessionAccountModule
         Select Case clsUtilData.POSShopProperty("HasBankAccountFeature")
             Case 0
                 Exit Sub
-            Case 1
-            Case 2
+            Case BANKACCOUNT_BYSESSION
+            Case BANKACCOUNT_BYENDDAY
                 Dim otherSessionTable As DataTable = BankAccountSQL.ListAllCloseSessionInDate(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, formatedSessionDateForSQL)
 
                 If otherSessionTable.Rows.Count > 0 Then
@@ -74,9 +74,9 @@ Module SessionAccountModule
 
         ' This is a comma-separated list of payment type values, passed as text to the receipt
         ' query.
-        Dim paymentTypeCompute As String = CStr(CInt(POSTypeClass.PaymentType.CashPayment)) & ", " & CStr(CInt(POSTypeClass.PaymentType.AdjustChange))
+        Dim paymentTypeList As String = CStr(CInt(POSTypeClass.PaymentType.CashPayment)) & ", " & CStr(CInt(POSTypeClass.PaymentType.AdjustChange))
 
-        Dim paymentDetailStatusCompute As String = CInt(POSTypeClass.PaymentDetailStatus.ALLPaid)
+        Dim transStatusList As String = CInt(POSTypeClass.PaymentDetailStatus.ALLPaid)
 
         Dim accountCashAmount As Decimal = Nothing
         Dim accountCashInAmount As Decimal = Nothing
@@ -84,7 +84,7 @@ Module SessionAccountModule
 
         accountCashAmount = 0
         For i As Integer = 0 To sessionIDList.Length - 1
-            accountCashAmount = accountCashAmount + BankAccountSQL.GetTotalPaymentFromReceipt(clsVariable.POSDBUtil, clsVariable.POSConn, sessionIDList(i), sessionComputerIDList(i), paymentDetailStatusCompute, paymentTypeCompute)
+            accountCashAmount = accountCashAmount + BankAccountSQL.GetTotalPaymentFromReceipt(clsVariable.POSDBUtil, clsVariable.POSConn, sessionIDList(i), sessionComputerIDList(i), transStatusList, paymentTypeList)
 
             If hasCashInOutForBankAccount = True Then
                 Dim cashInAmount As Decimal
@@ -117,8 +117,8 @@ Module SessionAccountModule
             adjustAmount = adjustAmount + BankAccountSQL.GetTotalAdjustAmount(clsVariable.POSDBUtil, clsVariable.POSConn, sessionIDList(i), sessionComputerIDList(i))
         Next
 
-        ' No fee is calculated here; it is always stored as 0.
-        Dim accountFeeAmount As Decimal = 0
+        ' No cash-change adjustment is calculated here; it is always stored as 0.
+        Dim adjustCashChangeAmount As Decimal = 0
 
         Dim getAccountSessionLinkedDt As DataTable
         ' Existing links are read before the transaction starts. These are the only old records
@@ -134,14 +134,14 @@ Module SessionAccountModule
         posAccountManagementTransaction = clsVariable.POSConn.BeginTransaction(IsolationLevel.Serializable)
         Try
 
-            Dim depositStaffID As Integer = Nothing
+            Dim isMultipleSession As Integer = Nothing
 
             ' Mode 0 has already exited, so only 1 and 2 reach this point.
             Select Case clsUtilData.POSShopProperty("HasBankAccountFeature")
-                Case 1
-                    depositStaffID = 0
-                Case 2
-                    depositStaffID = 1
+                Case BANKACCOUNT_BYSESSION
+                    isMultipleSession = 0
+                Case BANKACCOUNT_BYENDDAY
+                    isMultipleSession = 1
             End Select
 
             ' A deposit record linked to several sessions appears once per link, so its detail
@@ -155,7 +155,7 @@ Module SessionAccountModule
             ' The new ID is taken inside the transaction, after the old rows are gone.
             Dim sessionAccountID As Integer = BankAccountSQL.GetNewAccountID(clsVariable.POSDBUtil, clsVariable.POSConn, posAccountManagementTransaction, clsUtilData.POSShopID)
 
-            BankAccountSQL.InsertNewSessionBankAccountDetail(clsVariable.POSDBUtil, clsVariable.POSConn, posAccountManagementTransaction, sessionAccountID, clsUtilData.POSShopID, formatedSessionDateForSQL, accountTotalAmount, adjustAmount, accountFeeAmount, accountCashAmount, accountCashInAmount, accountCashOutAmount, depositStaffID, serverCurrentTime)
+            BankAccountSQL.InsertNewSessionBankAccountDetail(clsVariable.POSDBUtil, clsVariable.POSConn, posAccountManagementTransaction, sessionAccountID, clsUtilData.POSShopID, formatedSessionDateForSQL, accountTotalAmount, adjustAmount, adjustCashChangeAmount, accountCashAmount, accountCashInAmount, accountCashOutAmount, isMultipleSession, serverCurrentTime)
 
             For i As Integer = 0 To sessionIDList.Length - 1
                 BankAccountSQL.InsertSessionBankAccountLink(clsVariable.POSDBUtil, clsVariable.POSConn, posAccountManagementTransaction, sessionAccountID, clsUtilData.POSShopID, sessionIDList(i), sessionComputerIDList(i))
@@ -175,15 +175,15 @@ Module SessionAccountModule
     ''' </summary>
     Friend Function SessionBankAccountInfo(ByVal clsVariable As ClassGlobalVariable, ByVal accountID As Integer, ByVal accountShopID As Integer, ByVal subAccountID As Integer) As POSTypeClass.Data_SessionAccountInfo
         Dim dtBankInfo As DataTable
-        Dim dtBankAccountDetailList As DataTable
+        Dim dtSessionInfo As DataTable
 
-        dtBankAccountDetailList = New DataTable
+        dtSessionInfo = New DataTable
         dtBankInfo = Nothing
         ' The last argument is filled with the session rows of this record. It is later passed as
         ' the session table.
-        Dim getSessBankAccountInfo As DataTable = BankAccountSQL.GetSessionBankAccountDetail(clsVariable.POSDBUtil, clsVariable.POSConn, accountID, accountShopID, subAccountID, clsUtilData.POSComputerID, dtBankAccountDetailList)
+        Dim dtAccountInfo As DataTable = BankAccountSQL.GetSessionBankAccountDetail(clsVariable.POSDBUtil, clsVariable.POSConn, accountID, accountShopID, subAccountID, clsUtilData.POSComputerID, dtSessionInfo)
 
-        If getSessBankAccountInfo.Rows.Count = 0 Then
+        If dtAccountInfo.Rows.Count = 0 Then
             Dim invalidData As New POSTypeClass.Data_SessionAccountInfo
             invalidData.AccountID = -1
             Return invalidData
@@ -191,18 +191,13 @@ Module SessionAccountModule
 
         ' The shop's bank list is loaded only when no bank has been chosen yet (AccountBankID 0).
         ' Otherwise the list stays empty.
-        If getSessBankAccountInfo.Rows(0)("AccountBankID") = 0 Then
-            dtBankInfo = BankAccountSQL.ListBankAccountInfo(clsVariable.POSDBUtil, clsVariable.POSConn, getSessBankAccountInfo.Rows(0)("AccountShopID"))
+        If dtAccountInfo.Rows(0)("AccountBankID") = 0 Then
+            dtBankInfo = BankAccountSQL.ListBankAccountInfo(clsVariable.POSDBUtil, clsVariable.POSConn, dtAccountInfo.Rows(0)("AccountShopID"))
         Else
             dtBankInfo = New DataTable
         End If
 
-        Dim dtSesionDetail As DataTable = getSessBankAccountInfo
-        Dim dtPaymentDetail As DataTable = dtBankAccountDetailList
-
-        Dim accountData As POSTypeClass.Data_SessionAccountInfo = InsertDataIntoSessionAccountInfo(dtSesionDetail, 0, dtPaymentDetail, dtBankInfo)
-
-        Return accountData
+        Return InsertDataIntoSessionAccountInfo(dtAccountInfo, 0, dtSessionInfo, dtBankInfo)
 
     End Function
 
@@ -250,13 +245,13 @@ Module SessionAccountModule
     ''' Maps one deposit row, plus its matching session rows and a bank list, into a record.
     ''' Nullable text columns become "".
     ''' </summary>
-    Private Function InsertDataIntoSessionAccountInfo(ByVal dtSessionAccountInfo As DataTable, ByVal indexInSession As Integer, ByVal dtSessionInfo As DataTable, ByVal dtBankInfo As DataTable) As POSTypeClass.Data_SessionAccountInfo
+    Private Function InsertDataIntoSessionAccountInfo(ByVal dtSessionAccountInfo As DataTable, ByVal rowIndex As Integer, ByVal dtSessionInfo As DataTable, ByVal dtBankInfo As DataTable) As POSTypeClass.Data_SessionAccountInfo
         Dim accountData As New POSTypeClass.Data_SessionAccountInfo
 
-        accountData.AccountID = dtSessionAccountInfo.Rows(indexInSession)("AccountID")
-        accountData.AccountShopID = dtSessionAccountInfo.Rows(indexInSession)("AccountShopID")
-        accountData.AccountDate = dtSessionAccountInfo.Rows(indexInSession)("AccountDate")
-        If dtSessionAccountInfo.Rows(indexInSession)("IsMultipleSession") = 1 Then
+        accountData.AccountID = dtSessionAccountInfo.Rows(rowIndex)("AccountID")
+        accountData.AccountShopID = dtSessionAccountInfo.Rows(rowIndex)("AccountShopID")
+        accountData.AccountDate = dtSessionAccountInfo.Rows(rowIndex)("AccountDate")
+        If dtSessionAccountInfo.Rows(rowIndex)("IsMultipleSession") = 1 Then
             accountData.IsFromMultipleSession = True
         Else
             accountData.IsFromMultipleSession = False
@@ -303,56 +298,56 @@ Module SessionAccountModule
             accountData.SessionDetailList.Add(sessionInfo)
         Next
 
-        accountData.AmountInAccount = dtSessionAccountInfo.Rows(indexInSession)("AmountInAccount")
-        accountData.AmountToBankAccount = dtSessionAccountInfo.Rows(indexInSession)("AmountToBankInAccount")
-        accountData.AdjustAmount = dtSessionAccountInfo.Rows(indexInSession)("AdjustAmount")
-        accountData.AdjustCashChange = dtSessionAccountInfo.Rows(indexInSession)("AdjustCashChange")
-        accountData.AccountFee = dtSessionAccountInfo.Rows(indexInSession)("AccountFee")
+        accountData.AmountInAccount = dtSessionAccountInfo.Rows(rowIndex)("AmountInAccount")
+        accountData.AmountToBankAccount = dtSessionAccountInfo.Rows(rowIndex)("AmountToBankInAccount")
+        accountData.AdjustAmount = dtSessionAccountInfo.Rows(rowIndex)("AdjustAmount")
+        accountData.AdjustCashChange = dtSessionAccountInfo.Rows(rowIndex)("AdjustCashChange")
+        accountData.AccountFee = dtSessionAccountInfo.Rows(rowIndex)("AccountFee")
 
-        If IsDBNull(dtSessionAccountInfo.Rows(indexInSession)("AccountReference")) = False Then
-            accountData.AccountReference = dtSessionAccountInfo.Rows(indexInSession)("AccountReference")
+        If IsDBNull(dtSessionAccountInfo.Rows(rowIndex)("AccountReference")) = False Then
+            accountData.AccountReference = dtSessionAccountInfo.Rows(rowIndex)("AccountReference")
         Else
             accountData.AccountReference = ""
         End If
 
 
 
-        accountData.AccountBankID = dtSessionAccountInfo.Rows(indexInSession)("AccountBankID")
+        accountData.AccountBankID = dtSessionAccountInfo.Rows(rowIndex)("AccountBankID")
 
-        If IsDBNull(dtSessionAccountInfo.Rows(indexInSession)("AccountBankName")) = False Then
-            accountData.AccountBankName = dtSessionAccountInfo.Rows(indexInSession)("AccountBankName")
+        If IsDBNull(dtSessionAccountInfo.Rows(rowIndex)("AccountBankName")) = False Then
+            accountData.AccountBankName = dtSessionAccountInfo.Rows(rowIndex)("AccountBankName")
         Else
             accountData.AccountBankName = ""
         End If
 
-        If IsDBNull(dtSessionAccountInfo.Rows(indexInSession)("BankAccountNo")) = False Then
-            accountData.AccountNumber = dtSessionAccountInfo.Rows(indexInSession)("BankAccountNo")
+        If IsDBNull(dtSessionAccountInfo.Rows(rowIndex)("BankAccountNo")) = False Then
+            accountData.AccountNumber = dtSessionAccountInfo.Rows(rowIndex)("BankAccountNo")
         Else
             accountData.AccountNumber = ""
         End If
 
-        If IsDBNull(dtSessionAccountInfo.Rows(indexInSession)("BankDesp")) = False Then
-            accountData.AccountName = dtSessionAccountInfo.Rows(indexInSession)("BankDesp")
+        If IsDBNull(dtSessionAccountInfo.Rows(rowIndex)("BankDesp")) = False Then
+            accountData.AccountName = dtSessionAccountInfo.Rows(rowIndex)("BankDesp")
         Else
             accountData.AccountName = ""
         End If
 
-        accountData.DepositStaffID = dtSessionAccountInfo.Rows(indexInSession)("DepositStaffID")
+        accountData.DepositStaffID = dtSessionAccountInfo.Rows(rowIndex)("DepositStaffID")
 
-        If IsDBNull(dtSessionAccountInfo.Rows(indexInSession)("DepositDateTime")) = False Then
-            accountData.DepositDateTime = dtSessionAccountInfo.Rows(indexInSession)("DepositDateTime")
+        If IsDBNull(dtSessionAccountInfo.Rows(rowIndex)("DepositDateTime")) = False Then
+            accountData.DepositDateTime = dtSessionAccountInfo.Rows(rowIndex)("DepositDateTime")
         Else
             ' With no deposit time recorded, the account date is shown.
             accountData.DepositDateTime = accountData.AccountDate
         End If
 
-        If IsDBNull(dtSessionAccountInfo.Rows(indexInSession)("DepositNote")) = False Then
-            accountData.DepositNote = dtSessionAccountInfo.Rows(indexInSession)("DepositNote")
+        If IsDBNull(dtSessionAccountInfo.Rows(rowIndex)("DepositNote")) = False Then
+            accountData.DepositNote = dtSessionAccountInfo.Rows(rowIndex)("DepositNote")
         Else
             accountData.DepositNote = ""
         End If
 
-        accountData.SessionAccountStatus = dtSessionAccountInfo.Rows(indexInSession)("SessionAccountStatus")
+        accountData.SessionAccountStatus = dtSessionAccountInfo.Rows(rowIndex)("SessionAccountStatus")
 
         For i As Integer = 0 To dtBankInfo.Rows.Count - 1
             Dim bankInfo As New POSTypeClass.Data_SessionBankInfo
@@ -402,13 +397,13 @@ Module SessionAccountModule
         Dim formatedSessionStartDateForSQL As String = pRoMiSeUtil.PRoMiSeUtil.FormatDateForMySQL(sessionStartDate)
         Dim formatedSessionSndDateForSQL As String = pRoMiSeUtil.PRoMiSeUtil.FormatDateForMySQL(sessionEndDate)
 
-        Dim dtBankAccountDetailList As New DataTable
+        Dim dtSessionInfo As New DataTable
 
-        Dim dtAccountAccountInfo As DataTable = BankAccountSQL.GetSessionBankAccountDetail(clsVariable.POSDBUtil, clsVariable.POSConn, formatedSessionStartDateForSQL, formatedSessionSndDateForSQL, shopID, accountStatus, dtBankAccountDetailList)
+        Dim dtAccountInfo As DataTable = BankAccountSQL.GetSessionBankAccountDetail(clsVariable.POSDBUtil, clsVariable.POSConn, formatedSessionStartDateForSQL, formatedSessionSndDateForSQL, shopID, accountStatus, dtSessionInfo)
         Dim dtBankInfo As DataTable = BankAccountSQL.ListBankAccountInfo(clsVariable.POSDBUtil, clsVariable.POSConn, shopID)
 
-        For i As Integer = 0 To dtAccountAccountInfo.Rows.Count - 1
-            accountInfo.Add(InsertDataIntoSessionAccountInfo(dtAccountAccountInfo, i, dtBankAccountDetailList, dtBankInfo))
+        For i As Integer = 0 To dtAccountInfo.Rows.Count - 1
+            accountInfo.Add(InsertDataIntoSessionAccountInfo(dtAccountInfo, i, dtSessionInfo, dtBankInfo))
         Next
 
         Return accountInfo

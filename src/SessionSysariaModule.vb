@@ -18,53 +18,53 @@ Module SessionSysariaModule
         ' or set to a new empty DataTable, so the print routines can read Rows.Count directly.
         ' sessionID reaches only the temp-order build and the previous-session queries, and
         ' the two dates only the temp-order build. Everything else is keyed by computer ID.
-        Dim bolHasDeposit, bolIsTLSC As Boolean
+        Dim bolUseTransactionFromPickTransaction, bolIsTLSC As Boolean
         Dim bolHasAllSale, bolHasStockOnlySale, bolHasStockOnly As Boolean
-        Dim intDisplayProductType, intDeleteByComputer As Integer
-        Dim strSessionDate, strViewSaleMode, strSaleMode, strDisplayProductType, strProductCode, strStockOnly, strDepositDFormat As String
+        Dim intGroupBySaleMode, intOnlyFromComputerID As Integer
+        Dim strNotIncludeDocType, strVoidTransStatus, strStockOnlyTransStatus, strOrderStatus, strTransStatus, strDepositStatus As String
         'Create Date: 9 Feb 2009
         Dim sysariaFormat As SessionSysariaFormat_Data
-        Dim sessionFormatText As String
+        Dim productGroupCodeText As String
         ' The property 74 text is split into the format slots. The property 93 text is passed as
         ' the second argument, the sale-mode product group code list.
-        sessionFormatText = GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 93, "")
-        sysariaFormat = SessionSysariaFormat_Data.SetSessionSysariaFormatProperty(GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 74, ""), sessionFormatText)
+        productGroupCodeText = GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 93, "")
+        sysariaFormat = SessionSysariaFormat_Data.SetSessionSysariaFormatProperty(GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 74, ""), productGroupCodeText)
 
-        bolHasDeposit = False
-        ' The chosen receipt account becomes a one-value list for the temp-order build: "4" for
-        ' AccountA, "8" for AccountB, and empty for anything else. Only AccountA can raise the
-        ' deposit flag, and only when POS2ReceiptAccountType is 2.
+        bolUseTransactionFromPickTransaction = False
+        ' The chosen receipt account becomes a one-value list of document types the temp-order
+        ' build leaves out: "4" for AccountA, "8" for AccountB, and empty for anything else. Only
+        ' AccountA can raise the pick-transaction flag, and only when POS2ReceiptAccountType is 2.
         Select Case viewAccountType
             Case ViewReceiptAccountType.AccountA
-                strViewSaleMode = CStr(4)
-                If clsUtilData.POS2ReceiptAccountType = 2 Then bolHasDeposit = True
+                strNotIncludeDocType = CStr(4)
+                If clsUtilData.POS2ReceiptAccountType = 2 Then bolUseTransactionFromPickTransaction = True
             Case ViewReceiptAccountType.AccountB
-                strViewSaleMode = CStr(8)
+                strNotIncludeDocType = CStr(8)
             Case Else
-                strViewSaleMode = ""
+                strNotIncludeDocType = ""
         End Select
         'Create Date: 27 Dec 2012
         If SessionGlobal._sessionFormat.DisplaySessionProductType = SessionFormat_Data.DisplaySessionProduct.DisplayByGroupAllSaleMode Then
             ' 2 when departments are shown by group across all sale modes, 0 otherwise. The value
             ' is passed to the department and product queries in the main branch.
-            intDisplayProductType = 2
+            intGroupBySaleMode = GROUPSUMMARYSESSION_FORALLSALEMODE
         Else
-            intDisplayProductType = 0
+            intGroupBySaleMode = GROUPSUMMARYSESSION_FOREACHSALEMODE
         End If
         ' These are fixed lists passed as text. The multi-value ones are joined with a comma and a
-        ' space, e.g. strSaleMode is "5, 8" and strDepositDFormat is "1, 3, 2".
-        strDisplayProductType = CStr(11)
-        strStockOnly = CStr(2)
-        strSaleMode = CStr(5) & ", " & CStr(8)
-        strProductCode = CStr(1) & ", " & CStr(5)
-        strDepositDFormat = CStr(1) & ", " & CStr(3) & ", " & CStr(2)
+        ' space, e.g. strVoidTransStatus is "5, 8" and strDepositStatus is "1, 3, 2".
+        strStockOnlyTransStatus = CStr(11)
+        strTransStatus = CStr(2)
+        strVoidTransStatus = CStr(5) & ", " & CStr(8)
+        strOrderStatus = CStr(1) & ", " & CStr(5)
+        strDepositStatus = CStr(1) & ", " & CStr(3) & ", " & CStr(2)
         'create date: 23 Aug 2011
         'Set cash flag StockOnlyinSession, If Shop property PrintStockOnlyInSession is not 0 set as True.
         Try
             ' Any non-zero PrintStockOnlyInSession turns on the stock-only tables. A missing or
             ' unreadable property lands in the Catch and turns them off. Later checks compare the
             ' same property to 1 and 2 to pick which stock-only tables to build.
-            If clsUtilData.POSShopProperty.Item("PrintStockOnlyInSession") <> 0 Then bolHasStockOnly = True Else bolHasStockOnly = False
+            If clsUtilData.POSShopProperty.Item("PrintStockOnlyInSession") <> STOCKONLYINSESSSION_NOTDISPLAY Then bolHasStockOnly = True Else bolHasStockOnly = False
         Catch ex As Exception
             bolHasStockOnly = False
         End Try
@@ -80,16 +80,16 @@ Module SessionSysariaModule
         ' sale mode and the exclusion lists. The summary queries after it get just the computer
         ' ID, so it must run first.
         SQLTempOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.dtOrderTransactionField, clsUtilData.dtProductGroupField, sessionID, computerID, sessionDate, sessionEndDate, clsUtilData.POSShopID, _
-                                    clsUtilData.POSComputerID, bolHasStockOnly, clsUtilData.POSHasRedeemPoint, strViewSaleMode, bolHasDeposit, "", szExcludeProductGroupID, szExcludePayTypeID, _
+                                    clsUtilData.POSComputerID, bolHasStockOnly, clsUtilData.POSHasRedeemPoint, strNotIncludeDocType, bolUseTransactionFromPickTransaction, "", szExcludeProductGroupID, szExcludePayTypeID, _
                                     SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
 
         'create date: 6 Feb 2009
         If sysariaFormat.ProductGroupCodeForDisplayBySaleMode <> "" Then
-            SessionGlobal.dtSummarySession = GetSaleSummaryInSessionGroupBySaleModeProductGroup(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode, sysariaFormat.ProductGroupCodeForDisplayBySaleMode, clsUtilData.GetCurrentLangIDForProductGroupName)
+            SessionGlobal.dtSummarySession = GetSaleSummaryInSessionGroupBySaleModeProductGroup(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus, sysariaFormat.ProductGroupCodeForDisplayBySaleMode, clsUtilData.GetCurrentLangIDForProductGroupName)
         Else
-            SessionGlobal.dtSummarySession = GetSaleSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode, 0, clsUtilData.GetCurrentLangIDForProductGroupName)
+            SessionGlobal.dtSummarySession = GetSaleSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus, SALESUMMARYSESSION_ALL, clsUtilData.GetCurrentLangIDForProductGroupName)
         End If
-        SessionGlobal.dtSummarySessionOther = GetSaleSummaryOtherProductInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode, 0, False)
+        SessionGlobal.dtSummarySessionOther = GetSaleSummaryOtherProductInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus, SALESUMMARYSESSION_ALL, False)
 
         'create date : 14 Feb 2008
         'if have have stock only print or rey then create dt for stock only session.
@@ -101,14 +101,14 @@ Module SessionSysariaModule
         Else
             'Created date : 28 Apr 2011
             'if check property not print stock only
-            If clsUtilData.POSShopProperty.Item("PrintStockOnlyInSession") = 2 Then
+            If clsUtilData.POSShopProperty.Item("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYALLPRODUCT Then
                 ' Value 2 uses the all-product summary. Any other non-zero value uses the group
                 ' summary with mode 2.
-                SessionGlobal.dtSessionStockOnlySummary = GetSaleAllProductSummaryDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strDisplayProductType, strProductCode, 1, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
+                SessionGlobal.dtSessionStockOnlySummary = GetSaleAllProductSummaryDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnlyTransStatus, strOrderStatus, GROUPSUMMARYSESSION_FOROTHERRECEIPT, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
             Else
-                SessionGlobal.dtSessionStockOnlySummary = GetSaleSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strDisplayProductType, strProductCode, 2, clsUtilData.GetCurrentLangIDForProductGroupName)
+                SessionGlobal.dtSessionStockOnlySummary = GetSaleSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnlyTransStatus, strOrderStatus, SALESUMMARYSESSION_BYRECEIPT, clsUtilData.GetCurrentLangIDForProductGroupName)
             End If
-            SessionGlobal.dtSessionStockOnlySummaryOther = GetSaleSummaryOtherProductInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strDisplayProductType, strProductCode, 2, False)
+            SessionGlobal.dtSessionStockOnlySummaryOther = GetSaleSummaryOtherProductInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnlyTransStatus, strOrderStatus, SALESUMMARYSESSION_BYRECEIPT, False)
         End If
 
         ' bolHasAllSale is True only when the first row of the other-product summary has a
@@ -135,12 +135,12 @@ Module SessionSysariaModule
         If clsUtilData.POSHasRedeemPoint = True Then
             'create date: 23 Aug 2011
             'if property PrintStockOnly value is 2 find all product in shop property desplay product
-            If clsUtilData.POSShopProperty("PrintStockOnlyInSession") = 2 Then
+            If clsUtilData.POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYALLPRODUCT Then
                 ' Property value 2 asks the redeem summary for all products. Any other value does
                 ' not.
-                SessionGlobal.dtSessionRedeemSummary = GetRedeemSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, False, True, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
+                SessionGlobal.dtSessionRedeemSummary = GetRedeemSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, False, True, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
             Else
-                SessionGlobal.dtSessionRedeemSummary = GetRedeemSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, False, False, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
+                SessionGlobal.dtSessionRedeemSummary = GetRedeemSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, False, False, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
             End If
         Else
             SessionGlobal.dtSessionRedeemSummary = New DataTable
@@ -150,13 +150,12 @@ Module SessionSysariaModule
         SessionGlobal.dtSessionCashOut = New DataTable
 
         If clsUtilData.POSHasCashOutFeature = True Then
-            strSessionDate = ""
             ' Program property 74 is read here as a number. Exactly 99 passes True as the first
             ' flag; any other value, including the 0 fallback, passes False.
             If GetProgramPropertyValue(clsUtilData.POSProgramPropertyList, 74, 0) = 99 Then
-                SessionGlobal.dtSessionCashOut = GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True, sysariaFormat.DisplayAllCashInOutProduct, strSessionDate, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+                SessionGlobal.dtSessionCashOut = GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True, sysariaFormat.DisplayAllCashInOutProduct, "", False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             Else
-                SessionGlobal.dtSessionCashOut = GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, False, sysariaFormat.DisplayAllCashInOutProduct, strSessionDate, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+                SessionGlobal.dtSessionCashOut = GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, False, sysariaFormat.DisplayAllCashInOutProduct, "", False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             End If
         End If
         SessionGlobal.dtSessionQuestionDetail = New DataTable
@@ -215,32 +214,32 @@ Module SessionSysariaModule
                 SessionGlobal.ViewSessionDate = Nothing
             End If
             'Create Date: 10 Feb 2009
-            SessionGlobal.dtSessionDept = GetSaleDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode, intDisplayProductType, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName)
-            SessionGlobal.dtSessionProduct = GetSaleProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode, intDisplayProductType, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName, clsUtilData.GetCurrentLangIDForProductName)
-            SessionGlobal.dtSessionProductFromGroup = GetSaleProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode, intDisplayProductType, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
-            SessionGlobal.dtSessionShop = GetSaleShopSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode)
-            SessionGlobal.dtSessionTransSummary = GetTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, False)
-            SessionGlobal.dtSessionTransSummaryBySaleMode = GetTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, True)
-            SessionGlobal.dtSessionTotalPaymentBySaleMode = GetPayDetailSumaryBySaleMode(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
-            SessionGlobal.dtSessionMaxMinReceiptNumber = GetTransactionMinMaxReceiptInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, clsUtilData.POSMainProperty("FrontSystemType"), strStockOnly)
+            SessionGlobal.dtSessionDept = GetSaleDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus, intGroupBySaleMode, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName)
+            SessionGlobal.dtSessionProduct = GetSaleProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus, intGroupBySaleMode, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName, clsUtilData.GetCurrentLangIDForProductName)
+            SessionGlobal.dtSessionProductFromGroup = GetSaleProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus, intGroupBySaleMode, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
+            SessionGlobal.dtSessionShop = GetSaleShopSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus)
+            SessionGlobal.dtSessionTransSummary = GetTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, False)
+            SessionGlobal.dtSessionTransSummaryBySaleMode = GetTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, True)
+            SessionGlobal.dtSessionTotalPaymentBySaleMode = GetPayDetailSumaryBySaleMode(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+            SessionGlobal.dtSessionMaxMinReceiptNumber = GetTransactionMinMaxReceiptInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, clsUtilData.POSMainProperty("FrontSystemType"), strTransStatus)
             ' Same pay summary query as dtSessionPayType, but with the fixed list "5, 8" instead
             ' of the stock-only list. The trace report prints this table as the void lines.
             SessionGlobal.dtSessionVoidTransaction = GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, CStr(5) & ", " & CStr(8), False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             'create date: 6 Feb 2009
             SessionGlobal.dtSessionVoidSalePrice = GetVoidOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, CStr(5) & ", " & CStr(8))
-            SessionGlobal.dtSessionDiscountDetail = GetDiscountDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode)
+            SessionGlobal.dtSessionDiscountDetail = GetDiscountDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus)
             ' Uses ViewSessionDate set just above, which is Nothing when the session detail is
             ' empty.
-            SessionGlobal.dtSessionDiscountByPromotion = GetDiscountSummaryByPromotion(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, strProductCode, FormatDateForMySQL(SessionGlobal.ViewSessionDate), clsUtilData.POSShopID, False)
-            SessionGlobal.dtSessionPayType = GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+            SessionGlobal.dtSessionDiscountByPromotion = GetDiscountSummaryByPromotion(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus, FormatDateForMySQL(SessionGlobal.ViewSessionDate), clsUtilData.POSShopID, False)
+            SessionGlobal.dtSessionPayType = GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             If SessionGlobal._sessionFormat.PrintPayByCashDetailByPaidStaff = True Then
-                SessionGlobal.dtSessionPayByCashDetailByPaidStaff = GetPayByCashDetailByPaidStaffInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+                SessionGlobal.dtSessionPayByCashDetailByPaidStaff = GetPayByCashDetailByPaidStaffInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             Else
                 SessionGlobal.dtSessionPayByCashDetailByPaidStaff = New DataTable
             End If
-            SessionGlobal.dtSessionPayByCreditCardDetail = GetPayByCreditCardSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+            SessionGlobal.dtSessionPayByCreditCardDetail = GetPayByCreditCardSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             SessionGlobal.dtSessionPayByCM = GetPayByCreditMoneySummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
-            SessionGlobal.dtSessionDepositTransaction = GetDepositTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strDepositDFormat, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+            SessionGlobal.dtSessionDepositTransaction = GetDepositTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strDepositStatus, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
 
             ' Previous-session sales, current customers and previous cash out all need the session
             ' date from row 0, so without a detail row they are set empty. The
@@ -274,13 +273,13 @@ Module SessionSysariaModule
             ' display type outside these lists, leaves the empty table set just above.
             If clsUtilData.POSShopProperty("HasBankAccountFeature") <> 0 Then
                 Select Case clsUtilData.POSShopProperty("HasBankAccountFeature")
-                    Case 1
+                    Case BANKACCOUNT_BYSESSION
                         Select Case displayType
                             Case SessionGlobal.DisplaySessionType.CloseSession, SessionGlobal.DisplaySessionType.CompleteSession, SessionGlobal.DisplaySessionType.AllSessionInOneDay
                                 SessionGlobal.dtSessionBankAccountInfo = GetSessionBankAccountDetailFromSessionDetailTemp(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID)
                             Case Else
                         End Select
-                    Case 2
+                    Case BANKACCOUNT_BYENDDAY
                         Select Case displayType
                             Case SessionGlobal.DisplaySessionType.AllSessionInOneDay, SessionGlobal.DisplaySessionType.EndDay
                                 SessionGlobal.dtSessionBankAccountInfo = GetSessionBankAccountDetailFromSessionDetailTemp(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID)
@@ -293,14 +292,14 @@ Module SessionSysariaModule
             ' Whole-day reports pass -1 instead of a computer ID to the deleted-order summary.
             Select Case displayType
                 Case SessionGlobal.DisplaySessionType.AllSessionInOneDay, SessionGlobal.DisplaySessionType.EndDay
-                    intDeleteByComputer = -1
+                    intOnlyFromComputerID = -1
                 Case Else
-                    intDeleteByComputer = computerID
+                    intOnlyFromComputerID = computerID
             End Select
             'create date : 14 Feb 2008
-            SessionGlobal.dtTelralixCustomStockOnlySummary = GetDeleteOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, False, strStockOnly, strSaleMode, intDeleteByComputer, clsUtilData.POSComputerID, szExcludeProductGroupID, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+            SessionGlobal.dtTelralixCustomStockOnlySummary = GetDeleteOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, False, strTransStatus, strVoidTransStatus, intOnlyFromComputerID, clsUtilData.POSComputerID, szExcludeProductGroupID, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             If clsUtilData.POSExchangeCurrncyFeature = True Then
-                SessionGlobal.dtSessionCurrencyExchange = GetCurrencyExchangeSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+                SessionGlobal.dtSessionCurrencyExchange = GetCurrencyExchangeSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             Else
                 SessionGlobal.dtSessionCurrencyExchange = New DataTable
             End If
@@ -327,11 +326,11 @@ Module SessionSysariaModule
                 If SessionGlobal.dtSessionStockOnlySummary.Rows.Count <> 0 Then
                     ' The department and product breakdown is built only for
                     ' PrintStockOnlyInSession = 1. Value 2 keeps just the all-product summary.
-                    If clsUtilData.POSShopProperty("PrintStockOnlyInSession") = 1 Then
+                    If clsUtilData.POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYBYDEFAULTSETTING Then
                         'create date : 17 Sep 2011
-                        SessionGlobal.dtSessionStockOnlyDept = GetSaleDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strDisplayProductType, strProductCode, 1, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName)
-                        SessionGlobal.dtSessionStockOnlyProduct = GetSaleProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strDisplayProductType, strProductCode, 1, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName, clsUtilData.GetCurrentLangIDForProductName)
-                        SessionGlobal.dtSessionStockOnlyProductFromGroup = GetSaleProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strDisplayProductType, strProductCode, 1, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
+                        SessionGlobal.dtSessionStockOnlyDept = GetSaleDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnlyTransStatus, strOrderStatus, GROUPSUMMARYSESSION_FOROTHERRECEIPT, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName)
+                        SessionGlobal.dtSessionStockOnlyProduct = GetSaleProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnlyTransStatus, strOrderStatus, GROUPSUMMARYSESSION_FOROTHERRECEIPT, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName, clsUtilData.GetCurrentLangIDForProductName)
+                        SessionGlobal.dtSessionStockOnlyProductFromGroup = GetSaleProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnlyTransStatus, strOrderStatus, GROUPSUMMARYSESSION_FOROTHERRECEIPT, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
                     End If
                 End If
             Else
@@ -353,10 +352,10 @@ Module SessionSysariaModule
                 SessionGlobal.dtSessionRedeemProduct = New DataTable
                 SessionGlobal.dtSessionRedeemProductFromGroup = New DataTable
                 If SessionGlobal.dtSessionRedeemSummary.Rows.Count <> 0 Then
-                    If clsUtilData.POSShopProperty("PrintStockOnlyInSession") = 1 Then
-                        SessionGlobal.dtSessionRedeemDept = GetRedeemDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName)
-                        SessionGlobal.dtSessionRedeemProduct = GetRedeemProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName, clsUtilData.GetCurrentLangIDForProductName)
-                        SessionGlobal.dtSessionRedeemProductFromGroup = GetRedeemProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strStockOnly, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
+                    If clsUtilData.POSShopProperty("PrintStockOnlyInSession") = STOCKONLYINSESSSION_DISPLAYBYDEFAULTSETTING Then
+                        SessionGlobal.dtSessionRedeemDept = GetRedeemDeptSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName)
+                        SessionGlobal.dtSessionRedeemProduct = GetRedeemProductSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductDeptName, clsUtilData.GetCurrentLangIDForProductName)
+                        SessionGlobal.dtSessionRedeemProductFromGroup = GetRedeemProductSummaryDeptNotDisplayInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, clsUtilData.GetCurrentLangIDForProductGroupName, clsUtilData.GetCurrentLangIDForProductName)
                     End If
                 End If
             Else
@@ -366,7 +365,7 @@ Module SessionSysariaModule
             End If
 
             'Create Date: 13 Feb 2009
-            SessionGlobal.dtSessionOtherIncome = GetOtherIncomeInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.dtOtherIncomeField, clsUtilData.POSComputerID, strStockOnly, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+            SessionGlobal.dtSessionOtherIncome = GetOtherIncomeInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.dtOtherIncomeField, clsUtilData.POSComputerID, strTransStatus, False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
 
             'find total shop sale
             If SessionGlobal.dtSessionDetail.Rows.Count <> 0 Then
@@ -404,7 +403,7 @@ Module SessionSysariaModule
         End If
         ' Runs in both branches, even after everything above was emptied. The cash-drawer section
         ' later reads item 0 of SessionGlobal.cashInDrawerDetailList.
-        SetAndGetTotalCashInDrawerDetail(clsVariable, displayType, sessionForm, strStockOnly, strDepositDFormat)
+        SetAndGetTotalCashInDrawerDetail(clsVariable, displayType, sessionForm, strTransStatus, strDepositStatus)
 
         ' This is the last step, after every query and after the cash-drawer detail, all of which
         ' are given only the computer ID.
@@ -419,7 +418,7 @@ Module SessionSysariaModule
                                                          ByVal viewAccountType As ViewReceiptAccountType, ByVal displayType As SessionGlobal.DisplaySessionType)
 
         Dim sysariaFormat As SessionSysariaFormat_Data
-        Dim sessionFormatText As String
+        Dim productGroupCodeText As String
 
         ' The list is replaced before the empty check, so a session without detail rows yields an
         ' empty report rather than the previous one. The header code reads dtSessionDetail row 0
@@ -427,15 +426,15 @@ Module SessionSysariaModule
         SessionGlobal._printSessionList = New List(Of PrintSession_Data)
         If SessionGlobal.dtSessionDetail.Rows.Count = 0 Then Exit Sub
 
-        sessionFormatText = GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 93, "")
-        sysariaFormat = SessionSysariaFormat_Data.SetSessionSysariaFormatProperty(GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 74, ""), sessionFormatText)
+        productGroupCodeText = GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 93, "")
+        sysariaFormat = SessionSysariaFormat_Data.SetSessionSysariaFormatProperty(GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 74, ""), productGroupCodeText)
 
         ' Form 3 goes to PrepareSessionListForSysariaForm and form 4 to the buffet layout. Any
         ' other value leaves the list empty.
         Select Case sessionForm
-            Case 3
+            Case SESSIONFORM_SYSARIA
                 PrepareSessionListForSysariaForm(clsVariable, sessionDate, sysariaFormat, viewByStaff, sessionStaff, viewAccountType, displayType)
-            Case 4
+            Case SESSIONFORM_OISHIBUFFET
                 PrepareSessionListForSysariaBuffetForm(clsVariable, sessionDate, sysariaFormat, viewByStaff, sessionStaff, viewAccountType, displayType)
         End Select
 
@@ -455,7 +454,7 @@ Module SessionSysariaModule
         ' header and the print-by line.
         Dim sysDate As Date = GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn)
 
-        InsertSysariaSessionHeaderIntoList(clsVariable, 3, sessionStaff, displayType, sysDate)
+        InsertSysariaSessionHeaderIntoList(clsVariable, SESSIONFORM_SYSARIA, sessionStaff, displayType, sysDate)
 
         '--------------------------------
         ' Sales Count Data
@@ -507,19 +506,19 @@ Module SessionSysariaModule
         ' Print3Column takes left, right, then center. The payment count goes in the middle column
         ' and the money on the right.
         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, strTextLeft, strTextRight, strTextCenter)
-        Dim objPayment As Object
+        Dim objPayTypeID As Object
         '--------------------------------
         ' Total Payment Detail Data
         '--------------------------------
         For i = 0 To SessionGlobal.dtSessionPayType.Rows.Count - 1
             ' TypeID 1 and 2 get fixed English labels and 1004 gets a language text. Every other
             ' type prints its own PayTypeName.
-            objPayment = SessionGlobal.dtSessionPayType.Rows(i)("TypeID")
-            If objPayment = 1 Then
+            objPayTypeID = SessionGlobal.dtSessionPayType.Rows(i)("TypeID")
+            If objPayTypeID = 1 Then
                 strTextLeft = "Total Cash"
-            ElseIf objPayment = 2 Then
+            ElseIf objPayTypeID = 2 Then
                 strTextLeft = "Total Card"
-            ElseIf objPayment = 1004 Then
+            ElseIf objPayTypeID = 1004 Then
                 strTextLeft = GetLanguageText(27, 37, "ยอดจากมัดจำครั้งก่อน")
             Else
                 strTextLeft = SessionGlobal.dtSessionPayType.Rows(i)("PayTypeName")
@@ -775,7 +774,7 @@ Module SessionSysariaModule
         '------------------------------------------------------------
         ' Cash In Drawer Detail
         '------------------------------------------------------------
-        InsertSysariaSessionCashInDrawerIntoList(clsVariable, 3, displayType)
+        InsertSysariaSessionCashInDrawerIntoList(clsVariable, SESSIONFORM_SYSARIA, displayType)
         '-------------------------------------
         ' Cash Movement Detail Data
         '-------------------------------------
@@ -825,7 +824,7 @@ Module SessionSysariaModule
         Dim strTextLeft, strTextCenter, strTextRight As String
         Dim sysDate As Date = GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn)
 
-        InsertSysariaSessionHeaderIntoList(clsVariable, 4, sessionStaff, displayType, sysDate)
+        InsertSysariaSessionHeaderIntoList(clsVariable, SESSIONFORM_OISHIBUFFET, sessionStaff, displayType, sysDate)
 
         '--------------------------------
         ' Total Bill Data
@@ -1016,7 +1015,7 @@ Module SessionSysariaModule
         '------------------------------------------------------------
         ' Cash In Drawer Detail
         '------------------------------------------------------------
-        InsertSysariaSessionCashInDrawerIntoList(clsVariable, 4, displayType)
+        InsertSysariaSessionCashInDrawerIntoList(clsVariable, SESSIONFORM_OISHIBUFFET, displayType)
         '-------------------------------------
         ' Cash Movement Detail Data
         '-------------------------------------
@@ -1271,7 +1270,7 @@ Module SessionSysariaModule
                                                  ByVal displayType As SessionGlobal.DisplaySessionType, ByVal printTime As Date)
         Dim bolHasHeader As Boolean
         Dim dtHeader As DataTable
-        Dim strShopName As String
+        Dim strLineText As String
 
         ' Header text set 8 is used for day reports and set 9 for shift reports. The footer uses
         ' 28 and 29 the same way.
@@ -1290,8 +1289,8 @@ Module SessionSysariaModule
             For intLoop = 0 To dtHeader.Rows.Count - 1
                 ' Each stored line may contain #POS_NUM#, which is filled with this terminal's
                 ' register number.
-                strShopName = RetrieveReceiptHeaderString(clsVariable, dtHeader.Rows(intLoop)("TextInLine"), clsUtilData.POSComputerID)
-                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", strShopName, False, False, True, False, False)
+                strLineText = RetrieveReceiptHeaderString(clsVariable, dtHeader.Rows(intLoop)("TextInLine"), clsUtilData.POSComputerID)
+                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", strLineText, False, False, True, False, False)
             Next
             '----------------------------------------------------------------------
             ' Insert Blank Line
@@ -1303,43 +1302,43 @@ Module SessionSysariaModule
         Select Case displayType
             Case SessionGlobal.DisplaySessionType.AllSessionInOneDay, SessionGlobal.DisplaySessionType.EndDay
                 If bolHasHeader = False Then
-                    strShopName = "End Day Sales Report"
-                    InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", True, False, False, False, False)
+                    strLineText = "End Day Sales Report"
+                    InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", True, False, False, False, False)
                 End If
             Case Else
                 If bolHasHeader = False Then
-                    strShopName = "Shift Close Sales Report"
-                    InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", True, False, False, False, False)
+                    strLineText = "Shift Close Sales Report"
+                    InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", True, False, False, False, False)
                 End If
-                Dim strStaff As String
-                strShopName = "Cashier   : "
+                Dim strComputerName As String
+                strLineText = "Cashier   : "
                 ' The cashier line shows a computer name. It is this terminal's own name from its
                 ' properties, or a lookup when the session belongs to another computer. A null
                 ' name prints an empty value.
                 If SessionGlobal.dtSessionDetail.Rows(0)("ComputerID") = clsUtilData.POSComputerID Then
                     If Not (IsDBNull(clsUtilData.POSComputerProperty.Item("ComputerName"))) Then
-                        strStaff = clsUtilData.POSComputerProperty.Item("ComputerName")
+                        strComputerName = clsUtilData.POSComputerProperty.Item("ComputerName")
                     Else
-                        strStaff = ""
+                        strComputerName = ""
                     End If
                 Else
-                    strStaff = GetComputerName(clsVariable.POSDBUtil, clsVariable.POSConn, SessionGlobal.dtSessionDetail.Rows(0)("ComputerID"))
+                    strComputerName = GetComputerName(clsVariable.POSDBUtil, clsVariable.POSConn, SessionGlobal.dtSessionDetail.Rows(0)("ComputerID"))
                 End If
-                strShopName = strShopName & strStaff
-                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
+                strLineText = strLineText & strComputerName
+                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
         End Select
 
         ' Form 4 prints shop and branch before the dates. Form 3 prints them after, followed by a
         ' print date instead of END TIME.
-        If sessionForm = 4 Then
-            strShopName = "Shop   : " & SessionGlobal.dtSessionDetail.Rows(0)("ProductLevelName")
-            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
+        If sessionForm = SESSIONFORM_OISHIBUFFET Then
+            strLineText = "Shop   : " & SessionGlobal.dtSessionDetail.Rows(0)("ProductLevelName")
+            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
             'Create Date: 18 Feb 2011
             'Existing query and function can retreive shop branch by user.
             'Replace this retreive shop barnch with new ressult from query and function. 
-            strShopName = GetShopBranchName(clsVariable.POSDBUtil, clsVariable.POSConn, SessionGlobal.dtSessionDetail.Rows(0)("ProductLevelID"))
-            strShopName = "Branch  : " & strShopName
-            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
+            strLineText = GetShopBranchName(clsVariable.POSDBUtil, clsVariable.POSConn, SessionGlobal.dtSessionDetail.Rows(0)("ProductLevelID"))
+            strLineText = "Branch  : " & strLineText
+            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
             InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_Line, "", "", "", False, False, False, False, False)
         End If
 
@@ -1349,40 +1348,40 @@ Module SessionSysariaModule
 
         Select Case displayType
             Case SessionGlobal.DisplaySessionType.AllSessionInOneDay, SessionGlobal.DisplaySessionType.EndDay
-                If sessionForm = 3 Then
-                    strShopName = "Sale Date  :"
+                If sessionForm = SESSIONFORM_SYSARIA Then
+                    strLineText = "Sale Date  :"
                 Else
-                    strShopName = "START DATE :"
+                    strLineText = "START DATE :"
                 End If
-                strShopName = strShopName & " " & Format(SessionGlobal.dtSessionDetail.Rows(0)("SessionDate"), clsUtilData.StringFormat_PrintReceiptDate)
-                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
+                strLineText = strLineText & " " & Format(SessionGlobal.dtSessionDetail.Rows(0)("SessionDate"), clsUtilData.StringFormat_PrintReceiptDate)
+                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
             Case Else
-                strShopName = "Shift Date  : " & Format(SessionGlobal.dtSessionDetail.Rows(0)("SessionDate"), clsUtilData.StringFormat_PrintReceiptDate)
-                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
-                strShopName = "From Time : " & FormatDateTimeForDisplay(SessionGlobal.dtSessionDetail.Rows(0)("OpenSessionDateTime"), clsUtilData.StringFormat_PrintReceiptTime, clsUtilData.CurrentCultureString)
-                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
+                strLineText = "Shift Date  : " & Format(SessionGlobal.dtSessionDetail.Rows(0)("SessionDate"), clsUtilData.StringFormat_PrintReceiptDate)
+                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
+                strLineText = "From Time : " & FormatDateTimeForDisplay(SessionGlobal.dtSessionDetail.Rows(0)("OpenSessionDateTime"), clsUtilData.StringFormat_PrintReceiptTime, clsUtilData.CurrentCultureString)
+                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
                 ' A session without a close time is still open, so the terminal clock is shown, in
                 ' StringFormat_Time.
                 If Not IsDBNull(SessionGlobal.dtSessionDetail.Rows(0)("CloseSessionDateTime")) Then
-                    strShopName = "To Time  : " & FormatDateTimeForDisplay(SessionGlobal.dtSessionDetail.Rows(0)("CloseSessionDateTime"), clsUtilData.StringFormat_PrintReceiptTime, clsUtilData.CurrentCultureString)
+                    strLineText = "To Time  : " & FormatDateTimeForDisplay(SessionGlobal.dtSessionDetail.Rows(0)("CloseSessionDateTime"), clsUtilData.StringFormat_PrintReceiptTime, clsUtilData.CurrentCultureString)
                 Else
-                    strShopName = "To Time  : " & FormatDateTimeForDisplay(Now, clsUtilData.StringFormat_Time, clsUtilData.CurrentCultureString)
+                    strLineText = "To Time  : " & FormatDateTimeForDisplay(Now, clsUtilData.StringFormat_Time, clsUtilData.CurrentCultureString)
                 End If
-                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
+                InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
         End Select
 
-        If sessionForm = 3 Then
-            strShopName = "Shop   : " & SessionGlobal.dtSessionDetail.Rows(0)("ProductLevelName")
-            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
-            strShopName = GetShopBranchName(clsVariable.POSDBUtil, clsVariable.POSConn, SessionGlobal.dtSessionDetail.Rows(0)("ProductLevelID"))
-            strShopName = "Branch  : " & strShopName
-            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "", False, False, False, False, False)
+        If sessionForm = SESSIONFORM_SYSARIA Then
+            strLineText = "Shop   : " & SessionGlobal.dtSessionDetail.Rows(0)("ProductLevelName")
+            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
+            strLineText = GetShopBranchName(clsVariable.POSDBUtil, clsVariable.POSConn, SessionGlobal.dtSessionDetail.Rows(0)("ProductLevelID"))
+            strLineText = "Branch  : " & strLineText
+            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "", False, False, False, False, False)
 
-            strShopName = GetLanguageText(27, 102, "Print Date :") & " " & Format(printTime, clsUtilData.StringFormat_PrintReceiptDateTime)
-            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "")
+            strLineText = GetLanguageText(27, 102, "Print Date :") & " " & Format(printTime, clsUtilData.StringFormat_PrintReceiptDateTime)
+            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "")
         Else
-            strShopName = "END TIME : " & Format(printTime, clsUtilData.StringFormat_PrintReceiptDateTime)
-            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strShopName, "", "")
+            strLineText = "END TIME : " & Format(printTime, clsUtilData.StringFormat_PrintReceiptDateTime)
+            InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strLineText, "", "")
         End If
 
         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_BlankLine, "", "", "")
@@ -1420,7 +1419,7 @@ Module SessionSysariaModule
     Private Sub InsertSysariaSessionCashInDrawerIntoList(ByVal clsVariable As ClassGlobalVariable, ByVal sessionForm As Integer, ByVal displayType As SessionGlobal.DisplaySessionType)
         Dim bolShowCashTransaction, bolIsCurrentSession As Boolean
         Dim decTotalCash, decCashout As Decimal
-        Dim objCashInDrawerList As CashInDrawerInSession_Data
+        Dim objCashInDrawer As CashInDrawerInSession_Data
         Dim strTextLeft, strTextRight As String
         Dim diffAmountType As SessionGlobal.PrintDiffAmountType
 
@@ -1456,32 +1455,32 @@ Module SessionSysariaModule
         End Select
 
         If bolShowCashTransaction = True Then
-            objCashInDrawerList = SessionGlobal.cashInDrawerDetailList(0)
-            If sessionForm = 3 Then
+            objCashInDrawer = SessionGlobal.cashInDrawerDetailList(0)
+            If sessionForm = SESSIONFORM_SYSARIA Then
                 strTextLeft = GetLanguageText(27, 43, "สรุปเงินในลิ้นชัก")
                 InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, "", "", False, True)
             End If
 
             ' The opening float line appears only when the float is above 0.
-            If objCashInDrawerList.OpenAmount > CDec(0) Then
+            If objCashInDrawer.OpenAmount > CDec(0) Then
                 'Write Cash In Drawer for Start Amount
-                If sessionForm = 3 Then
+                If sessionForm = SESSIONFORM_SYSARIA Then
                     strTextLeft = GetLanguageText(27, 44, "เงินเริ่มต้นตอนเปิดรอบ")
                 Else
                     strTextLeft = "Float In"
                 End If
-                strTextRight = Format(objCashInDrawerList.OpenAmount, clsUtilData.StringFormat_Price)
+                strTextRight = Format(objCashInDrawer.OpenAmount, clsUtilData.StringFormat_Price)
                 InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "")
             End If
             'Create Date: 1 Aug 2010
             ' Write Cash In Drawer for Total Cash from Pay by Cash
-            If sessionForm = 3 Then
+            If sessionForm = SESSIONFORM_SYSARIA Then
                 strTextLeft = GetLanguageText(27, 45, "เงินสด")
             Else
                 strTextLeft = "Total Cash"
             End If
 
-            strTextRight = Format(objCashInDrawerList.PayByCash, clsUtilData.StringFormat_Price)
+            strTextRight = Format(objCashInDrawer.PayByCash, clsUtilData.StringFormat_Price)
             InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "")
 
             '-------------------------------------------------------------------
@@ -1494,16 +1493,16 @@ Module SessionSysariaModule
                 Select Case clsUtilData.POSShopSaleModeProperty.Rows(i)("SaleMode")
                     Case 4
                         strTextLeft = GetLanguageText(27, 46, "เงินสดจากการมัดจำ")
-                        strTextRight = Format(objCashInDrawerList.CashFromDepositSaleMode, clsUtilData.StringFormat_Price)
+                        strTextRight = Format(objCashInDrawer.CashFromDepositSaleMode, clsUtilData.StringFormat_Price)
                         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "")
                 End Select
             Next
             'create date: 21 Dec 2010
             'Write Cash in Drawer for Cash Transaction kept by CreidtMoney
-            If objCashInDrawerList.CashFromCreditMoney <> 0 Then
+            If objCashInDrawer.CashFromCreditMoney <> 0 Then
                 'Write total Cash amount that is return when pay by credit money
                 strTextLeft = GetLanguageText(27, 47, "เงินสดจากการจ่ายค้างชำระ")
-                strTextRight = Format(objCashInDrawerList.CashFromCreditMoney, clsUtilData.StringFormat_Price)
+                strTextRight = Format(objCashInDrawer.CashFromCreditMoney, clsUtilData.StringFormat_Price)
                 InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "")
             End If
 
@@ -1516,14 +1515,14 @@ Module SessionSysariaModule
                 ' Cash in and cash out lines need the feature and at least one cash movement row.
                 ' Each line is skipped when its value is 0, so negative values still print.
                 If SessionGlobal.dtSessionCashOut.Rows.Count > 0 Then
-                    If objCashInDrawerList.CashInAmount <> 0 Then
+                    If objCashInDrawer.CashInAmount <> 0 Then
                         strTextLeft = "Cash In"
-                        strTextRight = Format(objCashInDrawerList.CashInAmount, clsUtilData.StringFormat_Price)
+                        strTextRight = Format(objCashInDrawer.CashInAmount, clsUtilData.StringFormat_Price)
                         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "")
                     End If
                     'Create Date: 13 Aug 2010
                     'Include Deposit Cash Out to this value.
-                    decCashout = objCashInDrawerList.CashOutAmount + objCashInDrawerList.CashOutFromDepositCashAmount
+                    decCashout = objCashInDrawer.CashOutAmount + objCashInDrawer.CashOutFromDepositCashAmount
                     'create date: 1 Jan 2011
                     'Fix bug if cash out data insert minus value
                     If decCashout <> 0 Then
@@ -1539,13 +1538,13 @@ Module SessionSysariaModule
             '-------------------------------------------------------------------
             ' Write Total Cash in Drawer
             '-------------------------------------------------------------------
-            If sessionForm = 3 Then
+            If sessionForm = SESSIONFORM_SYSARIA Then
                 strTextLeft = GetLanguageText(27, 49, "เงินทั้งหมดในลิ้นชัก")
             Else
                 strTextLeft = "Cash In Drawer"
             End If
             ' This total is taken from the detail object, not added up from the lines above.
-            strTextRight = Format(objCashInDrawerList.TotalCashInDrawer, clsUtilData.StringFormat_Price)
+            strTextRight = Format(objCashInDrawer.TotalCashInDrawer, clsUtilData.StringFormat_Price)
             InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "", False, True)
             '-------------------------------------------------------------------
             ' Write Total Count Money that is inputed to system
@@ -1556,19 +1555,19 @@ Module SessionSysariaModule
 
                 ' Counted cash and short/over appear only when the diff type allows. Under
                 ' PrintDiffAmountAndAlwaysPrintShortOver, short/over also prints at 0.
-                If sessionForm = 3 Then
+                If sessionForm = SESSIONFORM_SYSARIA Then
                     strTextLeft = GetLanguageText(27, 50, "จำนวนเงินตอนปิดรอบ")
                 Else
                     strTextLeft = "Cash Count"
                 End If
-                strTextRight = Format(objCashInDrawerList.CloseAmount, clsUtilData.StringFormat_Price)
+                strTextRight = Format(objCashInDrawer.CloseAmount, clsUtilData.StringFormat_Price)
                 InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "", False, True)
 
                 'create date:  10 Jan 2011
                 'insert code that not show short over value
-                If objCashInDrawerList.ShortOverAmount <> CDec(0) Or diffAmountType = SessionGlobal.PrintDiffAmountType.PrintDiffAmountAndAlwaysPrintShortOver Then
+                If objCashInDrawer.ShortOverAmount <> CDec(0) Or diffAmountType = SessionGlobal.PrintDiffAmountType.PrintDiffAmountAndAlwaysPrintShortOver Then
                     strTextLeft = "Over/-Shot"
-                    strTextRight = Format(objCashInDrawerList.ShortOverAmount, clsUtilData.StringFormat_Price)
+                    strTextRight = Format(objCashInDrawer.ShortOverAmount, clsUtilData.StringFormat_Price)
                     InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "", False, True)
                 End If
             End If
@@ -1576,7 +1575,7 @@ Module SessionSysariaModule
             ' Cash Movement Detail Cash Summary
             '-----------------------------------------------------------------------------------------
             'Create Date: 21 Dec 2010
-            If sessionForm = 3 Then
+            If sessionForm = SESSIONFORM_SYSARIA Then
                 ' Form 3 only: a cash summary of sale cash, credit-money cash when non-zero, and
                 ' the cash in/out amount. Example: 5,000 + 300 + 150 = 5,450.
                 If clsUtilData.POSHasCashOutFeature = True Then
@@ -1589,25 +1588,25 @@ Module SessionSysariaModule
                         ' Write Cash In Drawer for Total Cash from Sale
                         '-------------------------------------------------------------------
                         strTextLeft = GetLanguageText(27, 53, "เงินสด")
-                        strTextRight = Format(objCashInDrawerList.PayByCash, clsUtilData.StringFormat_Price)
+                        strTextRight = Format(objCashInDrawer.PayByCash, clsUtilData.StringFormat_Price)
                         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "")
-                        decTotalCash = decTotalCash + objCashInDrawerList.PayByCash
+                        decTotalCash = decTotalCash + objCashInDrawer.PayByCash
 
                         '-------------------------------------------------------------------
                         ' Write Cash In Drawer for Total Cash from Cancel Credit Money
                         '-------------------------------------------------------------------
 
-                        If objCashInDrawerList.CashFromCreditMoney <> 0 Then
+                        If objCashInDrawer.CashFromCreditMoney <> 0 Then
                             strTextLeft = GetLanguageText(27, 54, "เงินสดจากการจ่ายค้างชำระ")
-                            strTextRight = Format(objCashInDrawerList.CashFromCreditMoney, clsUtilData.StringFormat_Price)
+                            strTextRight = Format(objCashInDrawer.CashFromCreditMoney, clsUtilData.StringFormat_Price)
                             InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "")
-                            decTotalCash = decTotalCash + objCashInDrawerList.CashFromCreditMoney
+                            decTotalCash = decTotalCash + objCashInDrawer.CashFromCreditMoney
                         End If
 
                         strTextLeft = GetLanguageText(27, 55, "Cash In/Out")
-                        strTextRight = Format(objCashInDrawerList.CashInOutAmount, clsUtilData.StringFormat_Price)
+                        strTextRight = Format(objCashInDrawer.CashInOutAmount, clsUtilData.StringFormat_Price)
                         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "")
-                        decTotalCash = decTotalCash + objCashInDrawerList.CashInOutAmount
+                        decTotalCash = decTotalCash + objCashInDrawer.CashInOutAmount
                         strTextLeft = GetLanguageText(27, 56, "ยอดเงินสดทั้งหมด")
                         strTextRight = Format(decTotalCash, clsUtilData.StringFormat_Price)
                         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeftRight, strTextLeft, strTextRight, "", False, True)
@@ -1715,15 +1714,15 @@ Module SessionSysariaModule
     ''' without the marker come back unchanged.
     ''' </summary>
     Private Function RetrieveReceiptHeaderString(ByVal clsVariable As ClassGlobalVariable, ByVal strHeader As String, ByVal closeComputerID As Integer) As String
-        Dim strRegisterNumber, strPositionText, strEndPositionText As String
+        Dim strRegisterNumber, markerPosition, tailStart As String
         Dim strTextToFind As String = "#POS_NUM#"
 
-        strPositionText = InStr(strHeader, strTextToFind)
-        If strPositionText = 0 Then Return strHeader
+        markerPosition = InStr(strHeader, strTextToFind)
+        If markerPosition = 0 Then Return strHeader
 
         ' This is the position just past the 9-character marker. Example: "POS #POS_NUM# A" finds
         ' the marker at 5, so the tail starts at 14 and the result is "POS " & number & " A".
-        strEndPositionText = strPositionText + Len(strTextToFind)
+        tailStart = markerPosition + Len(strTextToFind)
 
         ' Another computer's number is looked up in the database. This terminal's number comes
         ' from its own properties; DBNull gives an empty string, so the marker is simply removed.
@@ -1737,7 +1736,7 @@ Module SessionSysariaModule
             End If
         End If
 
-        Return Mid(strHeader, 1, strPositionText - 1) & strRegisterNumber & Mid(strHeader, strEndPositionText)
+        Return Mid(strHeader, 1, markerPosition - 1) & strRegisterNumber & Mid(strHeader, tailStart)
     End Function
     '-----------------------------------------------------------------------------------
     ' Void Transaction Data
@@ -1746,14 +1745,14 @@ Module SessionSysariaModule
         ' Trace report: deleted-order count and price, void totals per pay type, and the reprint
         ' count.
         Dim strTextLeft, strTextRight, strTextCenter As String
-        Dim intLoop As Integer
+        Dim intCount As Integer
         Dim i As Integer
         Dim decVoidPriceValue As Decimal
 
         strTextCenter = "--Trace Report--"
         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintCenter, "", "", strTextCenter)
 
-        intLoop = 0
+        intCount = 0
         decVoidPriceValue = CDec(0)
         ' Deleted orders come from row 0 of dtTelralixCustomStockOnlySummary. With no row, both
         ' count and price print as 0.
@@ -1764,18 +1763,18 @@ Module SessionSysariaModule
             If IsDBNull(SessionGlobal.dtTelralixCustomStockOnlySummary.Rows(0)("CancelPrice")) Then
                 SessionGlobal.dtTelralixCustomStockOnlySummary.Rows(0)("CancelPrice") = 0
             End If
-            intLoop = SessionGlobal.dtTelralixCustomStockOnlySummary.Rows(0)("CancelAmount")
+            intCount = SessionGlobal.dtTelralixCustomStockOnlySummary.Rows(0)("CancelAmount")
             decVoidPriceValue = CDec(SessionGlobal.dtTelralixCustomStockOnlySummary.Rows(0)("CancelPrice"))
         End If
 
         strTextLeft = "Cancel Order:"
-        strTextCenter = Format(intLoop, clsUtilData.StringFormat_Amount)
+        strTextCenter = Format(intCount, clsUtilData.StringFormat_Amount)
         If decVoidPriceValue = CDec(0) Then
             strTextRight = ""
         Else
             strTextRight = Format(decVoidPriceValue, clsUtilData.StringFormat_Price)
         End If
-        strTextCenter = Format(intLoop, clsUtilData.StringFormat_Amount)
+        strTextCenter = Format(intCount, clsUtilData.StringFormat_Amount)
         strTextRight = Format(decVoidPriceValue, clsUtilData.StringFormat_Price)
         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, strTextLeft, strTextRight, strTextCenter, False, True)
 
@@ -1792,16 +1791,16 @@ Module SessionSysariaModule
         strTextLeft = "Void Transaction"
         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_PrintLeft, strTextLeft, "", "")
 
-        intLoop = 0
+        intCount = 0
         decVoidPriceValue = CDec(0)
         ' Void counts and amounts add up across every pay type row. A zero void total leaves the
         ' amount column blank.
         For i = 0 To SessionGlobal.dtSessionVoidTransaction.Rows.Count - 1
-            intLoop = intLoop + SessionGlobal.dtSessionVoidTransaction.Rows(i)("NoOfPay")
+            intCount = intCount + SessionGlobal.dtSessionVoidTransaction.Rows(i)("NoOfPay")
             decVoidPriceValue = decVoidPriceValue + SessionGlobal.dtSessionVoidTransaction.Rows(i)("TotalPayPrice")
         Next
         strTextLeft = "Void Total :"
-        strTextCenter = Format(intLoop, clsUtilData.StringFormat_Amount)
+        strTextCenter = Format(intCount, clsUtilData.StringFormat_Amount)
         If decVoidPriceValue = CDec(0) Then
             strTextRight = ""
         Else
@@ -1809,14 +1808,14 @@ Module SessionSysariaModule
         End If
         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, strTextLeft, strTextRight, strTextCenter, False, True)
 
-        Dim objPayment As Object
+        Dim objPayTypeID As Object
         For i = 0 To SessionGlobal.dtSessionVoidTransaction.Rows.Count - 1
-            objPayment = SessionGlobal.dtSessionVoidTransaction.Rows(i)("TypeID")
-            If objPayment = 1 Then
+            objPayTypeID = SessionGlobal.dtSessionVoidTransaction.Rows(i)("TypeID")
+            If objPayTypeID = 1 Then
                 strTextLeft = "Void Cash :"
-            ElseIf objPayment = 2 Then
+            ElseIf objPayTypeID = 2 Then
                 strTextLeft = "Void Card :"
-            ElseIf objPayment = 1004 Then
+            ElseIf objPayTypeID = 1004 Then
                 strTextLeft = "Void " & GetLanguageText(27, 37, "ยอดจากมัดจำครั้งก่อน") & " :"
             Else
                 strTextLeft = "Void " & SessionGlobal.dtSessionVoidTransaction.Rows(i)("PayTypeName") & " :"
@@ -1842,15 +1841,15 @@ Module SessionSysariaModule
         strTextLeft = "RePrint Bill"
         ' No row, or a null count, prints 0 reprints.
         If SessionGlobal.dtSessionNumberOfBillDetail.Rows.Count = 0 Then
-            intLoop = 0
+            intCount = 0
         Else
             If Not (IsDBNull(SessionGlobal.dtSessionNumberOfBillDetail.Rows(0)("TotalReprintBillDetail"))) Then
-                intLoop = SessionGlobal.dtSessionNumberOfBillDetail.Rows(0)("TotalReprintBillDetail")
+                intCount = SessionGlobal.dtSessionNumberOfBillDetail.Rows(0)("TotalReprintBillDetail")
             Else
-                intLoop = 0
+                intCount = 0
             End If
         End If
-        strTextCenter = Format(intLoop, clsUtilData.StringFormat_Amount)
+        strTextCenter = Format(intCount, clsUtilData.StringFormat_Amount)
         strTextRight = ""
         InsertDataIntoPrintSessionList(SessionGlobal._printSessionList, PrintSession_Data.SessionLineType.LineType_Print3Column, strTextLeft, strTextRight, strTextCenter)
 
