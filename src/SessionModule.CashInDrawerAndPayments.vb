@@ -89,7 +89,7 @@ Partial Module SessionModule
             dtPayDetailCache = POSSessionSQL.GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, transStatus, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
             dtDepositTranSaleMode = POSSessionSQL.GetDepositTransactionSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, depositStatus, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
             dtPayByCreditMoney = POSSessionSQL.GetPayByCreditMoneySummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
-            pelberaNotIncludeCashOutType = CStr(3) + ", " + CStr(4)
+            pelberaNotIncludeCashOutType = "3, 4"
             dtCashOutOrderDetail = POSSessionSQL.GetCashInOutOrderDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True, False, pelberaNotIncludeCashOutType, True, _sessionFormat.NoDecimalDigitForCalculatePrice)
             If clsUtilData.POSPTTProperty.HasLoyaltyFeature Then
                 pttQRVoidTransaction = POSSessionSQL.PTT_GetSummaryVoidManualQRPaymentInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, True)

@@ -36,10 +36,10 @@ Module SessionSysariaModule
         ' AccountA can raise the pick-transaction flag, and only when POS2ReceiptAccountType is 2.
         Select Case viewAccountType
             Case ViewReceiptAccountType.AccountA
-                strNotIncludeDocType = CStr(4)
+                strNotIncludeDocType = "4"
                 If clsUtilData.POS2ReceiptAccountType = 2 Then bolUseTransactionFromPickTransaction = True
             Case ViewReceiptAccountType.AccountB
-                strNotIncludeDocType = CStr(8)
+                strNotIncludeDocType = "8"
             Case Else
                 strNotIncludeDocType = ""
         End Select
@@ -53,11 +53,11 @@ Module SessionSysariaModule
         End If
         ' These are fixed lists passed as text. The multi-value ones are joined with a comma and a
         ' space, e.g. strVoidTransStatus is "5, 8" and strDepositStatus is "1, 3, 2".
-        strStockOnlyTransStatus = CStr(11)
-        strTransStatus = CStr(2)
-        strVoidTransStatus = CStr(5) & ", " & CStr(8)
-        strOrderStatus = CStr(1) & ", " & CStr(5)
-        strDepositStatus = CStr(1) & ", " & CStr(3) & ", " & CStr(2)
+        strStockOnlyTransStatus = "11"
+        strTransStatus = "2"
+        strVoidTransStatus = "5, 8"
+        strOrderStatus = "1, 5"
+        strDepositStatus = "1, 3, 2"
         'create date: 23 Aug 2011
         'Set cash flag StockOnlyinSession, If Shop property PrintStockOnlyInSession is not 0 set as True.
         Try
@@ -224,9 +224,9 @@ Module SessionSysariaModule
             SessionGlobal.dtSessionMaxMinReceiptNumber = GetTransactionMinMaxReceiptInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, clsUtilData.POSMainProperty("FrontSystemType"), strTransStatus)
             ' Same pay summary query as dtSessionPayType, but with the fixed list "5, 8" instead
             ' of the stock-only list. The trace report prints this table as the void lines.
-            SessionGlobal.dtSessionVoidTransaction = GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, CStr(5) & ", " & CStr(8), False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
+            SessionGlobal.dtSessionVoidTransaction = GetPayDetailSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, "5, 8", False, SessionGlobal._sessionFormat.NoDecimalDigitForCalculatePrice)
             'create date: 6 Feb 2009
-            SessionGlobal.dtSessionVoidSalePrice = GetVoidOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, CStr(5) & ", " & CStr(8))
+            SessionGlobal.dtSessionVoidSalePrice = GetVoidOrderSummaryInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, "5, 8")
             SessionGlobal.dtSessionDiscountDetail = GetDiscountDetailInSession(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSComputerID, strTransStatus, strOrderStatus)
             ' Uses ViewSessionDate set just above, which is Nothing when the session detail is
             ' empty.
